@@ -190,7 +190,9 @@ Public Class clsIDDATA
         _objController.LoadDLL(RetornaDLLValida)
 
         ' The timer is started before ConnectServer so that the Tick handler sees the first state
-        ' change after the request and can end the wait below.
+        ' change after the request and can end the wait below. Mono attaches a timer only to a
+        ' thread whose message queue already exists, so one pump first creates it on this thread.
+        Application.DoEvents()
         tmrVerifyCommand.Start()
         If _objController.ConnectServer(IDData.enuTypeCom.enuComLan, cfg.IP, cfg.Porta) Then
             ' The Tick handler of tmrVerifyCommand is the only code that sets _conclui_conexao and
@@ -614,7 +616,7 @@ Public Class clsIDDATA
                         ' day position, space, then HH:mm. For example, NSR 42 with motive 3 gives
                         ' "… 0000000042 003 dd/MM/yyyy HH:mm".
                         linha.Length = 0
-                        linha.Append(_pis.PadLeft(11, "0").Substring(_pis.Length - 11))
+                        linha.Append(_pis.PadLeft(11, "0").Substring(Math.Max(_pis.Length, 11) - 11))
                         linha.Append(" ")
                         linha.Append(I.ToString.PadLeft(10, "0"))
                         linha.Append(" ")

@@ -1,4 +1,3 @@
-Imports System.Data
 Imports System.Threading
 Imports System.Text
 Imports Galnelia.DBA.ComandosBD

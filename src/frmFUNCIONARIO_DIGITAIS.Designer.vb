@@ -26,16 +26,16 @@ Partial Class frmFUNCIONARIO_DIGITAIS
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmFUNCIONARIO_DIGITAIS))
         Me.lblNOME = New System.Windows.Forms.Label()
         Me.ToolTip = New System.Windows.Forms.ToolTip(Me.components)
-        Me.btnFECHAR = New Secullum.ControlsNet.secBOTAO()
+        Me.btnFECHAR = New Galnelia.ControlsNet.secBOTAO()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.lblSITUACAO = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.lnkCAPTURAR = New System.Windows.Forms.LinkLabel()
         Me.lnkEXCLUIR = New System.Windows.Forms.LinkLabel()
         Me.lnkENVIAR = New System.Windows.Forms.LinkLabel()
-        Me.pnlPROCESSANDO = New Secullum.ControlsNet.secPANEL()
+        Me.pnlPROCESSANDO = New Galnelia.ControlsNet.secPANEL()
         Me.lblCONTADOR = New System.Windows.Forms.Label()
-        Me.btnCANCELAR = New Secullum.ControlsNet.secBOTAO()
+        Me.btnCANCELAR = New Galnelia.ControlsNet.secBOTAO()
         Me.prbPROC = New System.Windows.Forms.ProgressBar()
         Me.lblPROC_AVISO = New System.Windows.Forms.Label()
         Me.pnlPROCESSANDO.SuspendLayout()
@@ -206,16 +206,16 @@ Partial Class frmFUNCIONARIO_DIGITAIS
     End Sub
     Friend WithEvents lblNOME As System.Windows.Forms.Label
     Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
-    Friend WithEvents btnFECHAR As Secullum.ControlsNet.secBOTAO
+    Friend WithEvents btnFECHAR As Galnelia.ControlsNet.secBOTAO
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents lblSITUACAO As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents lnkCAPTURAR As System.Windows.Forms.LinkLabel
     Friend WithEvents lnkEXCLUIR As System.Windows.Forms.LinkLabel
     Friend WithEvents lnkENVIAR As System.Windows.Forms.LinkLabel
-    Friend WithEvents pnlPROCESSANDO As Secullum.ControlsNet.secPANEL
+    Friend WithEvents pnlPROCESSANDO As Galnelia.ControlsNet.secPANEL
     Friend WithEvents lblCONTADOR As System.Windows.Forms.Label
-    Friend WithEvents btnCANCELAR As Secullum.ControlsNet.secBOTAO
+    Friend WithEvents btnCANCELAR As Galnelia.ControlsNet.secBOTAO
     Friend WithEvents prbPROC As System.Windows.Forms.ProgressBar
     Friend WithEvents lblPROC_AVISO As System.Windows.Forms.Label
 End Class

@@ -75,12 +75,12 @@ Public Class frmFUNCIONARIO_DIGITAIS
         If msg = MsgBoxResult.Yes Then
 
             Dim BD As New BancoDeDados
-            Dim Tabela As Secullum.DBA.IDBConnection = BD.RetornaConexao
+            Dim Tabela As Galnelia.DBA.IDBConnection = BD.RetornaConexao
 
             Tabela.Inicia_Delete("funcionarios_digitais")
             ' Deletes by the fingerprint row's id, then reloads so the status and links match the
             ' database.
-            Tabela.Insere_Where("id", dtDIGITAL.Rows(0)("id").ToString, Secullum.DBA.TiposCampos.Numerico, "=")
+            Tabela.Insere_Where("id", dtDIGITAL.Rows(0)("id").ToString, Galnelia.DBA.TiposCampos.Numerico, "=")
             Tabela.Atualiza()
 
             Call CarregaFuncionario()
