@@ -196,6 +196,8 @@ Public Class frmBIOMETRIA
             With dgvBIO_EQUIP
                 .Columns.Clear()
                 .DataSource = dt
+                ' Mono's grid makes no column for a Byte() field, and btnRECEBER reads Biometria.
+                If .Columns("Biometria") Is Nothing Then .Columns.Add(New DataGridViewImageColumn With {.Name = "Biometria", .DataPropertyName = "Biometria"})
                 ' These column names come from the table filled by ReceberBiometrias. btnRECEBER
                 ' and btnAPAGAR_EQUIP read the same names.
                 .Columns("PIS").Visible = False
