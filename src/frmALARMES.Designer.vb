@@ -83,7 +83,7 @@ Partial Class frmALARMES
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmALARMES"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "ID REP"
         CType(Me.dgvALARMES, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
