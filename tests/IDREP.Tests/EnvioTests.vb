@@ -77,7 +77,7 @@ Public Class EnvioTests
         RodandoServico = False
         EscreveEmpresa()
         EscreveArquivo("fun_sai.txt",
-                       Funcionario("123", "José da Conceição", "12345678919", "I"),
+                       Funcionario("123", "José da Conceição", "01234567897", "I"),
                        Funcionario("456", "Novo Nome", "98765432103", "A"),
                        Funcionario("", "Saindo", "11122233390", "E"),
                        Funcionario("789", "PIS Errado", "11111111112", "I"))
@@ -87,7 +87,7 @@ Public Class EnvioTests
             Assert.Single(dialogos.Vistos)
         End Using
 
-        Dim incluido As XElement = Usuario("12345678919")
+        Dim incluido As XElement = Usuario("01234567897")
         Assert.Equal("Jose da Conceicao", incluido.<Nome>.Value)
         Assert.Equal("123", incluido.<Codigo>.Value)
         Assert.Equal("123", incluido.<CodBarras>.Value)
@@ -97,7 +97,7 @@ Public Class EnvioTests
         Assert.Equal(Template, Convert.FromBase64String(alterado.<Template>.Value))
         Assert.Null(Usuario("11122233390"))
         Assert.Null(Usuario("11111111112"))
-        Assert.Equal({"12345678919", "98765432103", "11122233390"}, File.ReadAllLines(pasta & "envio_ok.txt"))
+        Assert.Equal({"1234567897", "98765432103", "11122233390"}, File.ReadAllLines(pasta & "envio_ok.txt"))
         Assert.Equal("0", File.ReadAllText(pasta & "config_arquivo001.ini").Trim)
     End Sub
 
@@ -121,6 +121,19 @@ Public Class EnvioTests
         End Using
         Assert.Equal("123", Usuario("12345678919").<Codigo>.Value)
         Assert.Equal("", Usuario("12345678919").<CodBarras>.Value)
+    End Sub
+
+    <Fact>
+    Public Sub EnviaFuncionarios_ParaNoDecimoErro()
+        Prepara()
+        EscreveEmpresa()
+        EscreveArquivo("fun_sai.txt", Enumerable.Repeat(Funcionario("1", "PIS Errado", "11111111112", "I"), 10).Concat({Funcionario("2", "Último", "12345678919", "I")}).ToArray)
+        Dim resposta As String
+        Using rep As New clsIDDATA(1)
+            resposta = rep.EnviaFuncionarios(False, "")
+        End Using
+        Assert.EndsWith("Outros erros foram encontrados. Corrija os erros acima e tente novamente", resposta.TrimEnd)
+        Assert.Empty(Memoria.<Usuarios>)
     End Sub
 
     <Fact>
