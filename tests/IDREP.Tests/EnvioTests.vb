@@ -113,9 +113,9 @@ Public Class EnvioTests
         Assert.Equal("0", Usuario("12345678919").<Codigo>.Value)
         Assert.Equal("123", Usuario("12345678919").<CodBarras>.Value)
 
-        Prepara()
+        Dim vazia As XElement = <Memoria><Equipamento><Porta>7000</Porta></Equipamento></Memoria>
+        vazia.Save(ArquivoMemoria)
         File.WriteAllLines(pasta & "iddata_config001.ini", {"127.0.0.1", "7000", "0", "0", "50", "False"})
-        CaminhoSistema = pasta
         Using rep As New clsIDDATA(1)
             Assert.Equal("", rep.EnviaFuncionarios(False, ""))
         End Using
