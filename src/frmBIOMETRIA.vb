@@ -590,7 +590,7 @@ Public Class frmBIOMETRIA
 
                 objCON.Atualiza()
 
-                dgvBIO_SISTEMA.Rows.RemoveAt(dgvBIO_SISTEMA.SelectedRows(i).Index)
+                CType(dgvBIO_SISTEMA.SelectedRows(i).DataBoundItem, DataRowView).Delete()
 
                 If _cancelado Then
                     Mensagem("Processo Cancelado", 48)

@@ -66,6 +66,7 @@ Public Class BiometriaTests
     <Fact>
     Public Sub Apagar_TiraADigitalDoEquipamentoEDoBanco()
         Using conexao As SqliteConnection = PreparaBiometria(), frm As New frmBIOMETRIA, dialogos As New Dialogos(DialogResult.Yes)
+            Executa(conexao, "INSERT INTO funcionarios_digitais (funcionario_id, template_codigo, template, dedo, master) VALUES (3, 'id-103', @p0, 0, 0)", TemplateCarlos)
             frm.Show()
             frm.btnLISTAR.PerformClick()
             frm.dgvBIO_EQUIP.Rows(0).Selected = True
@@ -75,10 +76,10 @@ Public Class BiometriaTests
             Assert.Equal("0", carlos.<TemplateQuantidade>.Value)
             Assert.Equal("Carlos", carlos.<Nome>.Value)
 
-            Linha(frm.dgvBIO_SISTEMA, "Ana").Selected = True
+            Linha(frm.dgvBIO_SISTEMA, "Bruno").Selected = True
             frm.btnAPAGAR_SIST.PerformClick()
-            Assert.Equal(1, frm.dgvBIO_SISTEMA.Rows.Count)
-            Assert.Equal(0, Consulta(conexao, "SELECT * FROM funcionarios_digitais WHERE funcionario_id = 1").Rows.Count)
+            Assert.Equal({"101", "103"}, frm.dgvBIO_SISTEMA.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("n_identificador").Value)))
+            Assert.Equal(0, Consulta(conexao, "SELECT * FROM funcionarios_digitais WHERE funcionario_id = 2").Rows.Count)
             Assert.Equal(2, dialogos.Vistos.Count)
         End Using
     End Sub
