@@ -161,6 +161,22 @@ Public Class DigitaisTests
     End Sub
 
     <Fact>
+    Public Sub Enviar_AcrescentaAoEquipamentoQuemNaoEstaNele()
+        Using conexao As SqliteConnection = BiometriaTests.PreparaBiometria()
+            Executa(conexao, "UPDATE funcionarios_digitais SET funcionario_id = 2, template_codigo = 'id-102-1-404' WHERE template_codigo = 'id-102'")
+            Using frm As frmFUNCIONARIO_DIGITAIS = Abre(2)
+                Clica(frm.lnkENVIAR)
+            End Using
+        End Using
+        Dim bruno As XElement = Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000024")
+        Assert.Equal("Bruno", bruno.<Nome>.Value)
+        Assert.Equal(BiometriaTests.TemplateAna, Convert.FromBase64String(bruno.<Template>.Value))
+        Assert.Equal("1", bruno.<TemplateQuantidade>.Value)
+        Assert.Equal("404", bruno.<TemplateTamanho>.Value)
+        Assert.Contains("Biomeria enviada com êxito", Log)
+    End Sub
+
+    <Fact>
     Public Sub Excluir_ApagaADigitalDoBanco()
         Using conexao As SqliteConnection = BiometriaTests.PreparaBiometria(), dialogos As New Dialogos(DialogResult.Yes), frm As frmFUNCIONARIO_DIGITAIS = Abre(1)
             Clica(frm.lnkEXCLUIR)

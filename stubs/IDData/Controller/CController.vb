@@ -334,11 +334,16 @@ Namespace Controller
             Return True
         End Function
 
-        ''' <summary>Selects the user with that PIS for GetUserData; False when there is none.</summary>
+        ''' <summary>
+        ''' A request to the device: True when connected. It selects the user with that PIS for
+        ''' GetUserData or, when there is none, the device's empty record: a blank PIS and name,
+        ''' zero codes and counts, and no template, so that GetUserData zeroes the template buffers.
+        ''' </summary>
         Public Function ReadUserData(pis As String) As Boolean
             If Not IsConnected() Then Return False
-            _usuario = BuscaUsuario(LeMemoria(), pis)
-            Return _usuario IsNot Nothing
+            Dim usuarios As DataTable = LeMemoria().Tables("Usuarios")
+            _usuario = If(BuscaUsuario(usuarios.DataSet, pis), usuarios.NewRow)
+            Return True
         End Function
 
         ''' <summary>Selects the user at that position, counted from 1.</summary>
