@@ -21,8 +21,10 @@ Public Module modPRINCIPAL
     Public Sub Main(ByVal args As String())
         Application.EnableVisualStyles()
 
-        If args.Length < 2 Then
-            Mensagem("Uso: IDREP <config|envio|servico [datahora] [lista]|biometria|digitais <id>|registros|bobina|comunicacao> <código do equipamento>", MsgBoxStyle.Exclamation)
+        If args.Length < 2 OrElse (args(0).ToLower = "digitais" AndAlso args.Length < 3) Then
+            Mensagem("Uso: IDREP <config|envio|biometria|registros|bobina|comunicacao> <código do equipamento>" & vbNewLine &
+                     "     IDREP servico <código do equipamento> [datahora] [lista]" & vbNewLine &
+                     "     IDREP digitais <código do equipamento> <id do funcionário>", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
 

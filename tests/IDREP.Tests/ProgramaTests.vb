@@ -2,13 +2,15 @@
 Public Class ProgramaTests
 
     <Theory>
-    <InlineData("config", GetType(frmIDDATA))>
-    <InlineData("envio", GetType(frmENVIO))>
-    <InlineData("biometria", GetType(frmBIOMETRIA))>
-    <InlineData("digitais", GetType(frmFUNCIONARIO_DIGITAIS))>
-    Public Sub Main_AbreOFormularioDoComando(comando As String, formulario As Type)
+    <InlineData("config 1 1", GetType(frmIDDATA))>
+    <InlineData("envio 1 1", GetType(frmENVIO))>
+    <InlineData("biometria 1 1", GetType(frmBIOMETRIA))>
+    <InlineData("digitais 1 1", GetType(frmFUNCIONARIO_DIGITAIS))>
+    <InlineData("digitais 1", Nothing)>
+    Public Sub Main_AbreOFormularioDoComando(argumentos As String, formulario As Type)
         Prepara()
-        RodandoServico = False
+        ' Unattended, frmENVIO would close itself at once; without a form, the usage message is logged.
+        RodandoServico = formulario Is Nothing
         CriaBanco().Dispose()
         Dim abertos As New List(Of Type)
         Using fecha As New Timer With {.Interval = 200}
@@ -20,9 +22,10 @@ Public Class ProgramaTests
                                    End Sub
             Application.DoEvents()
             fecha.Start()
-            modPRINCIPAL.Main({comando, "1", "1"})
+            modPRINCIPAL.Main(argumentos.Split(" "c))
         End Using
-        Assert.Equal({formulario}, abertos.Distinct)
+        Assert.Equal(If(formulario Is Nothing, New Type() {}, {formulario}), abertos.Distinct)
+        Assert.Equal(formulario Is Nothing, Log.Contains("IDREP digitais <código do equipamento> <id do funcionário>"))
     End Sub
 
     <Fact>
