@@ -2,9 +2,9 @@
 Public Class ProgramaTests
 
     <Theory>
-    <InlineData("config 1 1", GetType(frmIDDATA))>
-    <InlineData("envio 1 1", GetType(frmENVIO))>
-    <InlineData("biometria 1 1", GetType(frmBIOMETRIA))>
+    <InlineData("config 1", GetType(frmIDDATA))>
+    <InlineData("envio 1", GetType(frmENVIO))>
+    <InlineData("biometria 1", GetType(frmBIOMETRIA))>
     <InlineData("digitais 1 1", GetType(frmFUNCIONARIO_DIGITAIS))>
     <InlineData("digitais 1", Nothing)>
     Public Sub Main_AbreOFormularioDoComando(argumentos As String, formulario As Type)
