@@ -64,7 +64,7 @@ Public Class clsIDDATA
 
     ''' <summary>
     ''' Set to True by tmrVerifyCommand_Tick when a connection attempt reaches Ready, NotAccessible
-    ''' or ReadyWithError. Conecta waits on this value.
+    ''' or ReadyWithError. Conecta clears it before each connection attempt and waits on it.
     ''' </summary>
     Dim _conclui_conexao As Object = False
 
@@ -193,9 +193,10 @@ Public Class clsIDDATA
         ' change after the request and can end the wait below. Mono attaches a timer only to a
         ' thread whose message queue already exists, so one pump first creates it on this thread.
         Application.DoEvents()
+        _conclui_conexao = False
         tmrVerifyCommand.Start()
         If _objController.ConnectServer(IDData.enuTypeCom.enuComLan, cfg.IP, cfg.Porta) Then
-            ' The Tick handler of tmrVerifyCommand is the only code that sets _conclui_conexao and
+            ' The Tick handler of tmrVerifyCommand is the only code that ends this wait and sets
             ' _bConnected. A Windows Forms timer ticks only while messages are pumped on its
             ' thread, so this loop needs Application.DoEvents; without it, neither flag would ever
             ' change here.
