@@ -245,12 +245,14 @@ Public Class frmENVIO
         If modPRINCIPAL.RodandoServico = True Then
 
             ' Runs the sends directly on the UI thread, one after another, then closes the form
-            ' without waiting for the user.
+            ' without waiting for the user. Nobody chooses a folder here, so a save to file writes
+            ' USERS.ubs in the exchange folder.
             If modPRINCIPAL.AgendDataHora Then
                 EnviaDataHora()
             End If
 
             If modPRINCIPAL.AgendLista Then
+                caminho = modPRINCIPAL.CaminhoSistema
                 EnviaFuncionarios()
             End If
 

@@ -186,7 +186,7 @@ Public Class EnvioTests
 
     <Fact>
     Public Sub Servico_EnviaDataHoraEListaEFecha()
-        Prepara(MemoriaComUsuarios)
+        Dim pasta As String = Prepara(MemoriaComUsuarios)
         EscreveEmpresa()
         EscreveArquivo("fun_sai.txt", Funcionario("123", "Ana", "12345678919", "I"))
         modPRINCIPAL.Main({"servico", "1", "datahora", "lista"})
@@ -195,6 +195,11 @@ Public Class EnvioTests
         Assert.NotNull(Usuario("12345678919"))
         Assert.Contains("Funcionários enviados com êxito", Log)
         Assert.Empty(Application.OpenForms.OfType(Of frmENVIO))
+
+        ' With "Salvar dados em arquivo" saved, the unattended run writes USERS.ubs in its folder.
+        File.WriteAllText(pasta & "config_arquivo001.ini", "-1")
+        modPRINCIPAL.Main({"servico", "1", "lista"})
+        Assert.StartsWith("12345678919;Ana;123", File.ReadAllLines(pasta & "USERS.ubs")(1))
     End Sub
 
 End Class
