@@ -62,6 +62,13 @@ Public Class frmFUNCIONARIO_DIGITAIS
 
     End Sub
 
+    Private Sub frmFUNCIONARIO_DIGITAIS_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+
+        ' The send's thread reports to this form, so it stays open while the send runs.
+        If pnlPROCESSANDO.Visible Then e.Cancel = True
+
+    End Sub
+
     Private Sub btnFECHAR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFECHAR.Click
 
         Me.Close()
@@ -98,6 +105,8 @@ Public Class frmFUNCIONARIO_DIGITAIS
         prbPROC.Value = 0
         Me.pnlPROCESSANDO.Visible = ativar
         btnCANCELAR.Enabled = True
+        ' One send at a time: the link comes back when the panel is hidden.
+        lnkENVIAR.Enabled = Not ativar
 
     End Sub
 

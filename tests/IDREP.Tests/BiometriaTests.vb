@@ -151,8 +151,21 @@ Public Class DigitaisTests
 
     <Fact>
     Public Sub Enviar_GravaADigitalNoEquipamento()
-        Using conexao As SqliteConnection = BiometriaTests.PreparaBiometria(), frm As frmFUNCIONARIO_DIGITAIS = Abre(1)
+        Dim enviarHabilitado As Boolean = True
+        Using conexao As SqliteConnection = BiometriaTests.PreparaBiometria(), frm As frmFUNCIONARIO_DIGITAIS = Abre(1), fecha As New Timer With {.Interval = 50}
+            ' Fechar during the send leaves the form open, and the send link is off meanwhile.
+            AddHandler fecha.Tick, Sub()
+                                       If frm.lblCONTADOR.Text <> "" Then
+                                           fecha.Stop()
+                                           enviarHabilitado = frm.lnkENVIAR.Enabled
+                                           frm.btnFECHAR.PerformClick()
+                                       End If
+                                   End Sub
+            fecha.Start()
             Clica(frm.lnkENVIAR)
+            Assert.False(enviarHabilitado)
+            Assert.True(frm.Visible)
+            Assert.True(frm.lnkENVIAR.Enabled)
         End Using
         Dim ana As XElement = Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000016")
         Assert.Equal(BiometriaTests.TemplateAna, Convert.FromBase64String(ana.<Template>.Value))
