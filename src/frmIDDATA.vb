@@ -5,9 +5,8 @@ Public Class frmIDDATA
     Private Sub frmIDREP_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         If alterou_tela Then
-            ' The save result is not used and e.Cancel is never set, so the form closes on either
-            ' answer.
-            If MessageBox.Show("As configurações do equipamento foram alteradas. Deseja salvar?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then SalvaConfiguracoes()
+            ' Answering Yes keeps the form open when the data is refused or not saved.
+            If MessageBox.Show("As configurações do equipamento foram alteradas. Deseja salvar?", "Aviso", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes AndAlso Not SalvaConfiguracoes() Then e.Cancel = True
         End If
 
     End Sub
@@ -94,6 +93,7 @@ Public Class frmIDDATA
 
     Private Sub btnCONCLUIR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCONCLUIR.Click
         If Not SalvaConfiguracoes() Then Exit Sub
+        alterou_tela = False
         Me.Close()
     End Sub
 

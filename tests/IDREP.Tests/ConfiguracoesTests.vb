@@ -17,7 +17,7 @@ Public Class ConfiguracoesTests
             frm.btnCONCLUIR.PerformClick()
 
             Assert.False(frm.Visible)
-            Assert.Single(dialogos.Vistos)
+            Assert.Empty(dialogos.Vistos)
         End Using
         Assert.Equal({"127.0.0.1", "7001", "2", "42", "80", "True"}, File.ReadAllLines(pasta & "iddata_config001.ini"))
     End Sub
@@ -67,6 +67,17 @@ Public Class ConfiguracoesTests
             Assert.Single(dialogos.Vistos)
         End Using
         Assert.Equal({"127.0.0.1", "7000", "0", "5", "50", "False"}, File.ReadAllLines(pasta & "iddata_config001.ini"))
+
+        ' Yes with a port that is refused keeps the form open and the file as it was.
+        Using frm As New frmIDDATA, dialogos As New Dialogos(DialogResult.Yes)
+            frm.Show()
+            frm.cboVALIDACAO.SelectedIndex = 2
+            frm.txtPorta.Text = "porta"
+            frm.btnCANCELAR.PerformClick()
+            Assert.True(frm.Visible)
+            Assert.Contains("Preencha a porta corretamente", Log)
+        End Using
+        Assert.Equal("0", File.ReadAllLines(pasta & "iddata_config001.ini")(2))
     End Sub
 
     <Fact>
