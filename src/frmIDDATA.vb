@@ -38,6 +38,7 @@ Public Class frmIDDATA
         Dim rep As New clsIDDATA(cod_equipamento)
 
         Dim dadosConfig As clsIDDATA.DadosConfig = rep.CarregaConfigs(cod_equipamento)
+        rep.Dispose()
 
         ' With no stored IP the designer defaults stay: port 7000, NSR 0, security 50.
         If dadosConfig.IP Is Nothing Then Exit Sub
@@ -71,8 +72,8 @@ Public Class frmIDDATA
         End If
 
 
-        ' IsNumeric alone accepts "1e3"; TryParse also requires an Integer, negatives included.
-        If Not IsNumeric(txtPorta.Text) OrElse Not Integer.TryParse(txtPorta.Text, 0) Then
+        ' IsNumeric alone accepts "1e3"; UShort.TryParse also requires a whole port from 0 to 65535.
+        If Not IsNumeric(txtPorta.Text) OrElse Not UShort.TryParse(txtPorta.Text, 0) Then
             Mensagem("Preencha a porta corretamente", MsgBoxStyle.Exclamation)
             txtPorta.Focus()
             Return False
@@ -229,6 +230,7 @@ Public Class frmIDDATA
                     Dim frmMostra As New frmALARMES
                     frmMostra.RecebeDados(ocorrencias)
                     frmMostra.ShowDialog()
+                    frmMostra.Dispose()
                 End If
             End If
         End Using
