@@ -1754,6 +1754,10 @@ Public Class clsIDDATA
 
                         If cont_tentativas > 5 Then proximo = False
 
+                    Else
+                        ' A request that keeps failing ends the listing after the same six attempts.
+                        cont_tentativas += 1
+                        If cont_tentativas > 5 Then Return False
                     End If
 
                 Loop

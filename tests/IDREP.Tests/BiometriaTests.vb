@@ -118,6 +118,24 @@ Public Class BiometriaTests
         Assert.Contains("Processo Cancelado", Log)
     End Sub
 
+    <Fact>
+    Public Sub Listar_FalhaQuandoOEquipamentoDeixaDeResponder()
+        Using conexao As SqliteConnection = PreparaBiometria(), frm As New frmBIOMETRIA, esvazia As New Timer With {.Interval = 50}
+            ' Once the count is read, the device no longer has the users it counted.
+            AddHandler esvazia.Tick, Sub()
+                                         If frm.lblCONTADOR.Text <> "" Then
+                                             esvazia.Stop()
+                                             Call <Memoria><Equipamento><Porta>7000</Porta></Equipamento></Memoria>.Save(ArquivoMemoria)
+                                         End If
+                                     End Sub
+            frm.Show()
+            esvazia.Start()
+            frm.btnLISTAR.PerformClick()
+            Assert.False(frm.pnlPROCESSANDO.Visible)
+        End Using
+        Assert.Contains("Houve um erro ao listar digitais do equipamento", Log)
+    End Sub
+
 End Class
 
 ''' <summary>Job 14: frmFUNCIONARIO_DIGITAIS, one employee's fingerprint.</summary>
