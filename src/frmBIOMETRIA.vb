@@ -640,6 +640,8 @@ Public Class frmBIOMETRIA
         prbPROC.Value = 0
         btnCANCELAR.Enabled = True
         lblCONTADOR.Text = ""
+        ' A process ends when its panel hides, so a cancel made during it is spent by then.
+        If Not visivel Then _cancelado = False
 
         'Vamos mostrar a mensagem de aguarde ao usuário
         If visivel Then
@@ -709,8 +711,8 @@ Public Class frmBIOMETRIA
             End If
         End If
 
-        ' Read by the caller once its work ends and cleared there. Disabling the button prevents a
-        ' second request.
+        ' Read by the caller once its work ends, and cleared at the latest when the processing
+        ' panel hides. Disabling the button prevents a second request.
         _cancelado = True
         btnCANCELAR.Enabled = False
 

@@ -119,6 +119,26 @@ Public Class BiometriaTests
     End Sub
 
     <Fact>
+    Public Sub Cancelar_NoRecebimentoNaoInterrompeOProximoProcesso()
+        Using conexao As SqliteConnection = PreparaBiometria(), frm As New frmBIOMETRIA, dialogos As New Dialogos(DialogResult.Yes)
+            Dim memoria As XElement = Ambiente.Memoria
+            memoria.<Usuarios>.First.Add(<TemplateTamanho>404</TemplateTamanho>, <TemplateQuantidade>1</TemplateQuantidade>, <Template><%= Convert.ToBase64String(TemplateAna) %></Template>)
+            memoria.Save(ArquivoMemoria)
+            frm.Show()
+            frm.btnLISTAR.PerformClick()
+            frm.btnMARCAR_EQUIP.PerformClick()
+            ' Cancelar is clicked while the first of the two templates is received.
+            frm.BeginInvoke(New MethodInvoker(AddressOf frm.btnCANCELAR.PerformClick))
+            frm.btnRECEBER.PerformClick()
+            Assert.Contains("Processo Cancelado", Log)
+
+            frm.btnMARCAR_SIST.PerformClick()
+            frm.btnAPAGAR_SIST.PerformClick()
+            Assert.Equal(0, frm.dgvBIO_SISTEMA.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Listar_FalhaQuandoOEquipamentoDeixaDeResponder()
         Using conexao As SqliteConnection = PreparaBiometria(), frm As New frmBIOMETRIA, esvazia As New Timer With {.Interval = 50}
             ' Once the count is read, the device no longer has the users it counted.
