@@ -409,9 +409,9 @@ Public Class frmBIOMETRIA
         sql.Append("SELECT f.id")
         sql.Append(" FROM funcionarios f")
         sql.Append(" WHERE f.n_identificador = '")
-        ' CInt drops leading zeros, so "00123" is searched as '123'. A non-numeric identifier
-        ' throws InvalidCastException, and btnRECEBER does not catch it.
-        sql.Append(CInt(n_identificador))
+        ' CLng drops leading zeros, so "00123" is searched as '123'. The identifier is the device's
+        ' UInteger code, which a Long always holds.
+        sql.Append(CLng(n_identificador))
         sql.Append("'")
 
         objConGalneliaDBA.PreparaSelectComando(sql.ToString, 0)

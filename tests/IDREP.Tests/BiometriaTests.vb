@@ -31,19 +31,24 @@ Public Class BiometriaTests
     <Fact>
     Public Sub ListaEReceber_GravaAsDigitaisDoEquipamentoNoBanco()
         Using conexao As SqliteConnection = PreparaBiometria(), frm As New frmBIOMETRIA, dialogos As New Dialogos(DialogResult.OK)
+            ' Carlos's code is above the largest Integer, as a UInteger code can be.
+            Executa(conexao, "UPDATE funcionarios SET n_identificador = '3000000000' WHERE id = 3")
+            Dim memoria As XElement = Ambiente.Memoria
+            memoria.<Usuarios>.Last.<Codigo>.Value = "3000000000"
+            memoria.Save(ArquivoMemoria)
             frm.Show()
             Assert.Equal({"Ana", "Bruno"}, frm.dgvBIO_SISTEMA.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("nome").Value)).OrderBy(Function(n) n))
             Assert.Equal(2L, Consulta(conexao, "SELECT funcionario_id FROM funcionarios_digitais WHERE template_codigo = 'id-102'").Rows(0)(0))
 
             frm.btnLISTAR.PerformClick()
             Assert.Equal(1, frm.dgvBIO_EQUIP.Rows.Count)
-            Assert.Equal("103", Linha(frm.dgvBIO_EQUIP, "Carlos").Cells("n_identificador").Value)
+            Assert.Equal("3000000000", Linha(frm.dgvBIO_EQUIP, "Carlos").Cells("n_identificador").Value)
 
             frm.dgvBIO_EQUIP.Rows(0).Selected = True
             frm.btnRECEBER.PerformClick()
 
             Dim recebida As DataTable = Consulta(conexao, "SELECT template_codigo, template FROM funcionarios_digitais WHERE funcionario_id = 3")
-            Assert.Equal("id-103-1-404", recebida.Rows(0)("template_codigo"))
+            Assert.Equal("id-3000000000-1-404", recebida.Rows(0)("template_codigo"))
             Assert.Equal(TemplateCarlos, recebida.Rows(0)("template"))
             Assert.Equal(3, frm.dgvBIO_SISTEMA.Rows.Count)
         End Using
