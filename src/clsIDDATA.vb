@@ -577,6 +577,8 @@ Public Class clsIDDATA
 
                 _tipo = 0
                 _motivo = 0
+                ' Each record gets its own retries.
+                tentativas = 0
 
                 If _objController.RequestEventByNSR(I) Then
 
