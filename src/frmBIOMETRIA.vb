@@ -487,10 +487,12 @@ Public Class frmBIOMETRIA
                     IDStructure.Pis = CStr(DTFuncionario.Rows(0)("n_pis"))
                     IDStructure.BiometriaConcatenada = CType(DTFuncionario.Rows(0)("template"), Byte())
                     ' With "id-123-2-400" this gives {"id", "123", "2", "400"}: quantity is 2 and
-                    ' size is 400.
+                    ' size is 400. A code without them, such as "id-123", sends both as zero.
                     Dim array As String() = (DTFuncionario.Rows(0)("template_codigo").ToString).Split("-")
-                    IDStructure.BiometriaQuantidade = CType(array(2), Byte)
-                    IDStructure.BiometriaTamanho = CInt(array(3))
+                    If array.Length > 3 Then
+                        IDStructure.BiometriaQuantidade = CType(array(2), Byte)
+                        IDStructure.BiometriaTamanho = CInt(array(3))
+                    End If
 
 
                     listaBios.Add(IDStructure)

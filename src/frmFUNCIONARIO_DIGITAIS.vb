@@ -132,11 +132,14 @@ Public Class frmFUNCIONARIO_DIGITAIS
 
             Dim template As String = dtDIGITAL.Rows(0)("template_codigo").ToString
             ' The third dash-separated field is the count and the fourth the size, so "a-b-2-404"
-            ' gives 2 and 404. Fewer than four fields, or a count above 255, throws.
+            ' gives 2 and 404. With fewer than four fields both stay zero; a count above 255
+            ' throws.
             Dim q_separados() As String = template.Split("-"c)
 
-            funcionario.BiometriaQuantidade = CByte(q_separados(2))
-            funcionario.BiometriaTamanho = CInt(q_separados(3))
+            If q_separados.Length > 3 Then
+                funcionario.BiometriaQuantidade = CByte(q_separados(2))
+                funcionario.BiometriaTamanho = CInt(q_separados(3))
+            End If
 
         End If
 

@@ -59,6 +59,7 @@ Public Class BiometriaTests
         Using conexao As SqliteConnection = PreparaBiometria(), frm As New frmBIOMETRIA, dialogos As New Dialogos(DialogResult.OK)
             frm.Show()
             Linha(frm.dgvBIO_SISTEMA, "Ana").Selected = True
+            Linha(frm.dgvBIO_SISTEMA, "Bruno").Selected = True
             frm.btnENVIAR.PerformClick()
         End Using
         Dim ana As XElement = Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000016")
@@ -66,6 +67,10 @@ Public Class BiometriaTests
         Assert.Equal("1", ana.<TemplateQuantidade>.Value)
         Assert.Equal(TemplateAna, Convert.FromBase64String(ana.<Template>.Value))
         Assert.Equal("Ana", ana.<Nome>.Value)
+        ' Bruno's code "id-102" gives no count or size, so those go as zero.
+        Dim bruno As XElement = Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000024")
+        Assert.Equal("0", bruno.<TemplateQuantidade>.Value)
+        Assert.Equal(TemplateAna, Convert.FromBase64String(bruno.<Template>.Value))
     End Sub
 
     <Fact>
@@ -223,12 +228,19 @@ Public Class DigitaisTests
             Using frm As frmFUNCIONARIO_DIGITAIS = Abre(2)
                 Clica(frm.lnkENVIAR)
             End Using
+            Dim bruno As XElement = Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000024")
+            Assert.Equal("Bruno", bruno.<Nome>.Value)
+            Assert.Equal(BiometriaTests.TemplateAna, Convert.FromBase64String(bruno.<Template>.Value))
+            Assert.Equal("1", bruno.<TemplateQuantidade>.Value)
+            Assert.Equal("404", bruno.<TemplateTamanho>.Value)
+
+            ' A code without count and size, such as "id-102", sends both as zero.
+            Executa(conexao, "UPDATE funcionarios_digitais SET template_codigo = 'id-102' WHERE funcionario_id = 2")
+            Using frm As frmFUNCIONARIO_DIGITAIS = Abre(2)
+                Clica(frm.lnkENVIAR)
+            End Using
+            Assert.Equal("0", Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000024").<TemplateQuantidade>.Value)
         End Using
-        Dim bruno As XElement = Memoria.<Usuarios>.Single(Function(u) u.<Pis>.Value = "10000000024")
-        Assert.Equal("Bruno", bruno.<Nome>.Value)
-        Assert.Equal(BiometriaTests.TemplateAna, Convert.FromBase64String(bruno.<Template>.Value))
-        Assert.Equal("1", bruno.<TemplateQuantidade>.Value)
-        Assert.Equal("404", bruno.<TemplateTamanho>.Value)
         Assert.Contains("Biomeria enviada com êxito", Log)
     End Sub
 
