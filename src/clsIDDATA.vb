@@ -1204,10 +1204,10 @@ Public Class clsIDDATA
                 If _objController.GetAlarmData_24H_Pressed(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     ' Mes 0 means this alarm holds no record.
                     If Mes <> 0 Then
-                        ' The text is month/day/year, and Date.TryParse reads it with the current
-                        ' culture. When parsing fails, dtAlarme becomes Date.MinValue, and the row
-                        ' shows 01/01/0001 00:00:00.
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        ' The text is month/day/year, read with the invariant culture whatever the
+                        ' user's culture. When parsing fails, dtAlarme becomes Date.MinValue, and
+                        ' the row shows 01/01/0001 00:00:00.
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Relatório 24 Horas pressionada", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1233,7 +1233,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_USBFiscal(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("USB Fiscal ativada", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1256,7 +1256,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_24H_Emitted(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Relatório 24 Horas emitido", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1279,7 +1279,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_NoPaper(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Impressora sem papel", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1302,7 +1302,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_USBDados(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("USB Dados ativada", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1325,7 +1325,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_GateOpened(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Porta da impressora aberta", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1348,7 +1348,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_PaperRoll_90(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Bobina de papel atingiu 90% de consumo", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1371,7 +1371,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_MPR_75(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Memória MRP com 75% da capacidade", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1394,7 +1394,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_MPR_Full(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Memória MRP cheia", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1417,7 +1417,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_MT_75(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Memória MT com 75% da capacidade", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1440,7 +1440,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_MT_Full(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Memória MT cheia", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1463,7 +1463,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_BatteryCriticalLevel(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Nível de carga da bateria em estado crítico", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1486,7 +1486,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_BlockViolation(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Equipamento bloqueado por violação", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1509,7 +1509,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_UnblockSuccess(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Equipamento desbloqueado com sucesso", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1532,7 +1532,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_UnblockTried(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Tentativa de desbloqueio do equipamento", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1555,7 +1555,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_Cutter_75(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Vida útil do Cutter atingiu 75%", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1578,7 +1578,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_Cutter_Full(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Tempo de vida útil do Cutter esgotado", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1601,7 +1601,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_Printer_75(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Vida útil da impressora atingiu 75%", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)
@@ -1624,7 +1624,7 @@ Public Class clsIDDATA
 
                 If _objController.GetAlarmData_Printer_Full(Ndx, Mes, Dia, Ano, Hora, Min, Seg) Then
                     If Mes <> 0 Then
-                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), dtAlarme)
+                        Date.TryParse(String.Format("{0}/{1}/{2} {3}:{4}:{5}", Mes, Dia, Ano, Hora, Min, Seg), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dtAlarme)
                         tabela.Rows.Add("Tempo de vida útil da impressora esgotado", dtAlarme.ToString(formatoDataHora))
 
                         SleepComDoEvents(tempo_espera)

@@ -128,19 +128,26 @@ Public Class ConfiguracoesTests
                     <Alarmes><Nome>NoPaper</Nome><DataHora>2026-03-04T05:06:07</DataHora></Alarmes>
                     <Alarmes><Nome>Cutter_75</Nome><DataHora>2026-03-05T10:00:00</DataHora></Alarmes>
                 </Memoria>)
-        Using frm As New frmIDDATA, dialogos As New Dialogos(DialogResult.OK)
-            frm.Show()
-            frm.tabPanel.SelectedIndex = 1
-            Clica(frm.lnkVerificarAlarmes)
+        ' The dates read the same under a day-first culture.
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Try
+            Using frm As New frmIDDATA, dialogos As New Dialogos(DialogResult.OK)
+                frm.Show()
+                frm.tabPanel.SelectedIndex = 1
+                Clica(frm.lnkVerificarAlarmes)
 
-            Dim alarmes As DataTable = dialogos.Vistos.OfType(Of frmALARMES).Single.dgvALARMES.DataSource
-            Assert.Equal({"Impressora sem papel", "Vida útil do Cutter atingiu 75%"}, alarmes.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Alarme"))))
-            Assert.Equal("04/03/2026 05:06:07", alarmes.Rows(0)("DataHora"))
-            Assert.Empty(Memoria.<Alarmes>)
+                Dim alarmes As DataTable = dialogos.Vistos.OfType(Of frmALARMES).Single.dgvALARMES.DataSource
+                Assert.Equal({"Impressora sem papel", "Vida útil do Cutter atingiu 75%"}, alarmes.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Alarme"))))
+                Assert.Equal("04/03/2026 05:06:07", alarmes.Rows(0)("DataHora"))
+                Assert.Empty(Memoria.<Alarmes>)
 
-            Clica(frm.lnkVerificarAlarmes)
-            Assert.Contains("Não houveram ocorrências desde a última verificação", Log)
-        End Using
+                Clica(frm.lnkVerificarAlarmes)
+                Assert.Contains("Não houveram ocorrências desde a última verificação", Log)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
     End Sub
 
 End Class
