@@ -706,235 +706,241 @@ Public Class clsIDDATA
         Dim swr_EnvioOK As New StreamWriter(CaminhoSistema & "envio_ok.txt", False, ANSI)
 
         Dim swr_Config_Arquivo As New StreamWriter(CaminhoSistema & "config_arquivo" & meuCONFIGS.Codigo.ToString("000") & ".ini", False)
-        Dim listaF = ConverteFuncionarios()
+        ' Both files are closed on every way out; an error that ends the run is its message.
+        Try
+            Dim listaF = ConverteFuncionarios()
 
-        Dim mensagem As New StringBuilder
+            Dim mensagem As New StringBuilder
 
-        Dim qtdeErros As Integer = 0
-        Dim qtdeProcessados As Integer = 0
+            Dim qtdeErros As Integer = 0
+            Dim qtdeProcessados As Integer = 0
 
-        Dim objConfig = CarregaConfigs(meuCONFIGS.Codigo)
+            Dim objConfig = CarregaConfigs(meuCONFIGS.Codigo)
 
-        Dim Pis_invalido As Boolean = False
-        Dim FAIL As Boolean = False
-        Dim NumTemplatesFIM1 As UShort
-        Dim NumTemplatesFIM2 As Byte
-        Dim Templates_FIM1(403) As Byte
-        Dim Templates_FIM2(403) As Byte
+            Dim Pis_invalido As Boolean = False
+            Dim FAIL As Boolean = False
+            Dim NumTemplatesFIM1 As UShort
+            Dim NumTemplatesFIM2 As Byte
+            Dim Templates_FIM1(403) As Byte
+            Dim Templates_FIM2(403) As Byte
 
-        Dim BioConcatenada(0) As Byte
+            Dim BioConcatenada(0) As Byte
 
-        If listaF Is Nothing Then Return "Arquivo de funcionários não encontrado"
+            If listaF Is Nothing Then Return "Arquivo de funcionários não encontrado"
 
-        'GARANTE QUE DASA O COMANDO DE ENVIO
-        If ArquivoTexto = False Then
-            If Not Conecta() Then Return "Falha ao conectar com o equipamento"
-        Else
-            Dim empresa = ConverteEmpresa()
-            Dim configsEmpresa = CarregaConfigs(meuCONFIGS.Codigo)
-            If String.IsNullOrEmpty(empresa.Nome) Then Return "Arquivo de empresa não encontrado"
+            'GARANTE QUE DASA O COMANDO DE ENVIO
+            If ArquivoTexto = False Then
+                If Not Conecta() Then Return "Falha ao conectar com o equipamento"
+            Else
+                Dim empresa = ConverteEmpresa()
+                Dim configsEmpresa = CarregaConfigs(meuCONFIGS.Codigo)
+                If String.IsNullOrEmpty(empresa.Nome) Then Return "Arquivo de empresa não encontrado"
 
-            ' The employer header uses the same CEI rule as EnviaEmpresas: "0" plus the digits.
-            Dim cei As String = "0"
+                ' The employer header uses the same CEI rule as EnviaEmpresas: "0" plus the digits.
+                Dim cei As String = "0"
 
-            If empresa.CEI <> "" Then
-                For i = 0 To empresa.CEI.Length - 1
-                    If IsNumeric(empresa.CEI.Substring(i, 1)) Then cei = cei & empresa.CEI.Substring(i, 1)
-                Next
+                If empresa.CEI <> "" Then
+                    For i = 0 To empresa.CEI.Length - 1
+                        If IsNumeric(empresa.CEI.Substring(i, 1)) Then cei = cei & empresa.CEI.Substring(i, 1)
+                    Next
+                End If
+                ' The USB export only needs the DLL loaded; this branch never calls Conecta.
+                _objController.LoadDLL(RetornaDLLValida)
+                _objController.CreateFile(caminhoUBS & "\USERS.ubs", CUInt(listaF.Count), empresa.Nome, empresa.identificacaoEmpresa, cei, empresa.Endereco, "")
+
             End If
-            ' The USB export only needs the DLL loaded; this branch never calls Conecta.
-            _objController.LoadDLL(RetornaDLLValida)
-            _objController.CreateFile(caminhoUBS & "\USERS.ubs", CUInt(listaF.Count), empresa.Nome, empresa.identificacaoEmpresa, cei, empresa.Endereco, "")
 
-        End If
+            For Each f As IDDataFuncionario In listaF
 
-        For Each f As IDDataFuncionario In listaF
+                qtdeProcessados += 1
+                ' FAIL holds the last controller result, with True meaning the device accepted the
+                ' call. Only True adds the PIS to envio_ok.txt at the end of the iteration. In file
+                ' mode FAIL stays False, and the PIS is written right after the export instead.
+                FAIL = False
+                RaiseEvent Progresso("", listaF.Count, qtdeProcessados)
 
-            qtdeProcessados += 1
-            ' FAIL holds the last controller result, with True meaning the device accepted the
-            ' call. Only True adds the PIS to envio_ok.txt at the end of the iteration. In file
-            ' mode FAIL stays False, and the PIS is written right after the export instead.
-            FAIL = False
-            RaiseEvent Progresso("", listaF.Count, qtdeProcessados)
+                ' Up to three tries per employee, but only an exception leads to another try. A try
+                ' that returns normally, successful or not, ends the loop at Exit For.
+                For i = 1 To 3
 
-            ' Up to three tries per employee, but only an exception leads to another try. A try
-            ' that returns normally, successful or not, ends the loop at Exit For.
-            For i = 1 To 3
+                    Try
 
-                Try
+                        Dim s As String = ""
+                        Dim matr_aux As String = ""
 
-                    Dim s As String = ""
-                    Dim matr_aux As String = ""
+                        For Each c As Char In f.CodBarras.ToCharArray
+                            If IsNumeric(c) Then
+                                s += c
+                            End If
+                        Next
 
-                    For Each c As Char In f.CodBarras.ToCharArray
-                        If IsNumeric(c) Then
-                            s += c
+                        matr_aux = s
+
+                        ' With SomenteBarras the keyboard code is cleared and only the barcode is
+                        ' sent. With SomenteTeclado the barcode is cleared.
+                        If meuCONFIGS.Validacao = TipoValidacao.SomenteBarras Then
+                            s = ""
+                        ElseIf meuCONFIGS.Validacao = TipoValidacao.SomenteTeclado Then
+                            matr_aux = ""
                         End If
-                    Next
 
-                    matr_aux = s
-
-                    ' With SomenteBarras the keyboard code is cleared and only the barcode is
-                    ' sent. With SomenteTeclado the barcode is cleared.
-                    If meuCONFIGS.Validacao = TipoValidacao.SomenteBarras Then
-                        s = ""
-                    ElseIf meuCONFIGS.Validacao = TipoValidacao.SomenteTeclado Then
-                        matr_aux = ""
-                    End If
-
-                    Dim matricula As UInteger
+                        Dim matricula As UInteger
 
 
-                    ' A blank or out-of-range code becomes "0", so the CUInt(s) calls below cannot
-                    ' throw.
-                    If Not UInteger.TryParse(s, matricula) Then s = "0"
+                        ' A blank or out-of-range code becomes "0", so the CUInt(s) calls below cannot
+                        ' throw.
+                        If Not UInteger.TryParse(s, matricula) Then s = "0"
 
-                    Dim Piss As Long
+                        Dim Piss As Long
 
-                    If Long.TryParse(f.Pis, Piss) Then
-                        If CLng(f.Pis) = 0 Then
-                            Pis_invalido = True
+                        If Long.TryParse(f.Pis, Piss) Then
+                            If CLng(f.Pis) = 0 Then
+                                Pis_invalido = True
+                            End If
+                        Else
+                            If f.Pis.Trim = "" Then
+                                Pis_invalido = True
+                            End If
                         End If
-                    Else
-                        If f.Pis.Trim = "" Then
-                            Pis_invalido = True
-                        End If
-                    End If
 
-                    ' A PIS rejected by ValidaPis is reported once; the employee is not retried
-                    ' and not listed in envio_ok.txt.
-                    If Not ValidaPis(f.Pis) Then
-                        mensagem.AppendLine("O funcionário '" & f.Nome & "' possui PIS/PASEP inválido")
-                        qtdeErros += 1
+                        ' A PIS rejected by ValidaPis is reported once; the employee is not retried
+                        ' and not listed in envio_ok.txt.
+                        If Not ValidaPis(f.Pis) Then
+                            mensagem.AppendLine("O funcionário '" & f.Nome & "' possui PIS/PASEP inválido")
+                            qtdeErros += 1
+                            Exit For
+                        End If
+
+                        f.Nome = Tira_Acentos(f.Nome).Replace("´", "")
+                        Dim tamanho As String = ""
+                        For Each c As Char In f.Nome.ToCharArray
+                            ' The name keeps only letters, digits, spaces, commas and periods, and is
+                            ' cut to 52 characters, matching the 52-character name buffer used with
+                            ' GetUserData.
+                            If Char.IsLetter(c) Or Char.IsDigit(c) Or c = " " Or c = "," Or c = "." Then tamanho += c
+                        Next
+                        If tamanho.Length > 52 Then tamanho = tamanho.Substring(0, 52)
+
+                        Dim Cod_Barras As UShort
+                        ' A value above 65535, or a blank one, leaves Cod_Barras at 0.
+                        UShort.TryParse(matr_aux, Cod_Barras)
+
+                        If Not ArquivoTexto Then
+
+                            Select Case f.Status
+
+                                Case TipoOperacao.Inclusao
+
+                                    ' A new user is sent with an empty biometric block.
+                                    Array.Resize(BioConcatenada, 0)
+                                    FAIL = _objController.AddUser(f.Pis, tamanho, CUInt(s), matr_aux, CByte(0), CUInt(Cod_Barras), CByte(0), 4, "", Nothing, 0, 0, BioConcatenada)
+
+                                Case TipoOperacao.Alteracao
+
+                                    'Necessário ler, checar eventuais excluídos, alterar se encontrado
+                                    FAIL = _objController.ReadUserData(f.Pis)
+                                    ' GetUserData is called only after the read request has had time
+                                    ' to answer.
+                                    AguardaRetorno()
+
+                                    ' Reading back the stored user lets the change below resend its
+                                    ' fingerprints. When the read fails, the template counts and
+                                    ' buffers are zeroed.
+                                    If FAIL Then
+                                        Dim s_aux1 As New String(" ", 11)
+                                        Dim s_aux2 As New String(" ", 52)
+                                        Dim u_aux As UInteger = 0
+                                        Dim s_aux3 As New String(" ", 20)
+                                        Dim b_aux1 As Byte = 0
+                                        Dim us_aux As UInt16 = 0US
+                                        Dim b_aux2 As Byte = 0
+                                        Dim s_aux4 As String = New String(" ", 8)
+                                        Dim biometria As New IO.MemoryStream
+
+                                        FAIL = _objController.GetUserData(s_aux1, s_aux2, u_aux, s_aux3, b_aux1, us_aux, b_aux2, s_aux4, 0, biometria, NumTemplatesFIM1, NumTemplatesFIM2, Templates_FIM1, Templates_FIM2)
+                                    End If
+
+                                    If Not FAIL Then
+                                        NumTemplatesFIM1 = 0
+                                        NumTemplatesFIM2 = 0
+                                        Array.Clear(Templates_FIM1, 0, Templates_FIM1.Length)
+                                        Array.Clear(Templates_FIM2, 0, Templates_FIM2.Length)
+                                    Else
+                                        ' Templates_FIM1 went in as GetUserData's 13th argument and
+                                        ' Templates_FIM2 as the 14th. The block is therefore the 13th
+                                        ' argument's bytes at offsets 0 to 403, then the 14th's, 808
+                                        ' bytes in all. ReceberBiometrias builds the same layout,
+                                        ' though its local names are the other way round.
+                                        Array.Resize(BioConcatenada, (Templates_FIM1.Length + Templates_FIM2.Length))
+                                        Array.Copy(Templates_FIM1, BioConcatenada, Templates_FIM1.Length)
+                                        Array.ConstrainedCopy(Templates_FIM2, 0, BioConcatenada, Templates_FIM1.Length, Templates_FIM2.Length)
+                                    End If
+
+                                    FAIL = _objController.ChangeUserData(f.Pis, f.Pis, tamanho, CUInt(s), matr_aux, CByte(0), Cod_Barras, CByte(0), "", Nothing, NumTemplatesFIM1, NumTemplatesFIM2, BioConcatenada)
+
+                                Case TipoOperacao.Exclusao
+
+                                    FAIL = _objController.DeleteUser(f.Pis)
+
+                            End Select
+                            AguardaRetorno()
+                        Else
+                            ' Exclusao entries are not written to the USB file.
+                            If ArquivoTexto And f.Status <> TipoOperacao.Exclusao Then
+                                Array.Resize(BioConcatenada, 2)
+                                _objController.ExportUbsUser(f.Pis, f.Nome, CUInt(s), f.CodBarras, CUInt(Cod_Barras), CByte(0), "", 7, BioConcatenada, 0UI)
+                                swr_EnvioOK.WriteLine(TiraZerosEsquerda(f.Pis.Trim))
+                            End If
+                        End If
                         Exit For
-                    End If
+                    Catch ex As Exception
+                        qtdeErros += 1
+                        mensagem.AppendLine(ex.Message)
+                    End Try
+                Next
 
-                    f.Nome = Tira_Acentos(f.Nome).Replace("´", "")
-                    Dim tamanho As String = ""
-                    For Each c As Char In f.Nome.ToCharArray
-                        ' The name keeps only letters, digits, spaces, commas and periods, and is
-                        ' cut to 52 characters, matching the 52-character name buffer used with
-                        ' GetUserData.
-                        If Char.IsLetter(c) Or Char.IsDigit(c) Or c = " " Or c = "," Or c = "." Then tamanho += c
-                    Next
-                    If tamanho.Length > 52 Then tamanho = tamanho.Substring(0, 52)
-
-                    Dim Cod_Barras As UShort
-                    ' A value above 65535, or a blank one, leaves Cod_Barras at 0.
-                    UShort.TryParse(matr_aux, Cod_Barras)
-
-                    If Not ArquivoTexto Then
-
-                        Select Case f.Status
-
-                            Case TipoOperacao.Inclusao
-
-                                ' A new user is sent with an empty biometric block.
-                                Array.Resize(BioConcatenada, 0)
-                                FAIL = _objController.AddUser(f.Pis, tamanho, CUInt(s), matr_aux, CByte(0), CUInt(Cod_Barras), CByte(0), 4, "", Nothing, 0, 0, BioConcatenada)
-
-                            Case TipoOperacao.Alteracao
-
-                                'Necessário ler, checar eventuais excluídos, alterar se encontrado
-                                FAIL = _objController.ReadUserData(f.Pis)
-                                ' GetUserData is called only after the read request has had time
-                                ' to answer.
-                                AguardaRetorno()
-
-                                ' Reading back the stored user lets the change below resend its
-                                ' fingerprints. When the read fails, the template counts and
-                                ' buffers are zeroed.
-                                If FAIL Then
-                                    Dim s_aux1 As New String(" ", 11)
-                                    Dim s_aux2 As New String(" ", 52)
-                                    Dim u_aux As UInteger = 0
-                                    Dim s_aux3 As New String(" ", 20)
-                                    Dim b_aux1 As Byte = 0
-                                    Dim us_aux As UInt16 = 0US
-                                    Dim b_aux2 As Byte = 0
-                                    Dim s_aux4 As String = New String(" ", 8)
-                                    Dim biometria As New IO.MemoryStream
-
-                                    FAIL = _objController.GetUserData(s_aux1, s_aux2, u_aux, s_aux3, b_aux1, us_aux, b_aux2, s_aux4, 0, biometria, NumTemplatesFIM1, NumTemplatesFIM2, Templates_FIM1, Templates_FIM2)
-                                End If
-
-                                If Not FAIL Then
-                                    NumTemplatesFIM1 = 0
-                                    NumTemplatesFIM2 = 0
-                                    Array.Clear(Templates_FIM1, 0, Templates_FIM1.Length)
-                                    Array.Clear(Templates_FIM2, 0, Templates_FIM2.Length)
-                                Else
-                                    ' Templates_FIM1 went in as GetUserData's 13th argument and
-                                    ' Templates_FIM2 as the 14th. The block is therefore the 13th
-                                    ' argument's bytes at offsets 0 to 403, then the 14th's, 808
-                                    ' bytes in all. ReceberBiometrias builds the same layout,
-                                    ' though its local names are the other way round.
-                                    Array.Resize(BioConcatenada, (Templates_FIM1.Length + Templates_FIM2.Length))
-                                    Array.Copy(Templates_FIM1, BioConcatenada, Templates_FIM1.Length)
-                                    Array.ConstrainedCopy(Templates_FIM2, 0, BioConcatenada, Templates_FIM1.Length, Templates_FIM2.Length)
-                                End If
-
-                                FAIL = _objController.ChangeUserData(f.Pis, f.Pis, tamanho, CUInt(s), matr_aux, CByte(0), Cod_Barras, CByte(0), "", Nothing, NumTemplatesFIM1, NumTemplatesFIM2, BioConcatenada)
-
-                            Case TipoOperacao.Exclusao
-
-                                FAIL = _objController.DeleteUser(f.Pis)
-
-                        End Select
-                        AguardaRetorno()
-                    Else
-                        ' Exclusao entries are not written to the USB file.
-                        If ArquivoTexto And f.Status <> TipoOperacao.Exclusao Then
-                            Array.Resize(BioConcatenada, 2)
-                            _objController.ExportUbsUser(f.Pis, f.Nome, CUInt(s), f.CodBarras, CUInt(Cod_Barras), CByte(0), "", 7, BioConcatenada, 0UI)
-                            swr_EnvioOK.WriteLine(TiraZerosEsquerda(f.Pis.Trim))
-                        End If
-                    End If
+                ' The run stops once ten errors have been counted, and the remaining employees are not
+                ' processed.
+                If mensagem.ToString.Trim.ToLower <> "" AndAlso qtdeErros >= 10 Then
+                    mensagem.AppendLine("Outros erros foram encontrados. Corrija os erros acima e tente novamente")
                     Exit For
-                Catch ex As Exception
-                    qtdeErros += 1
-                    mensagem.AppendLine(ex.Message)
-                End Try
+                End If
+
+                If FAIL = True Then swr_EnvioOK.WriteLine(TiraZerosEsquerda(f.Pis.Trim))
+
+
+                If cancelou Then
+                    mensagem.Append("Operação Cancelada")
+                    Exit For
+                End If
+
             Next
 
-            ' The run stops once ten errors have been counted, and the remaining employees are not
-            ' processed.
-            If mensagem.ToString.Trim.ToLower <> "" AndAlso qtdeErros >= 10 Then
-                mensagem.AppendLine("Outros erros foram encontrados. Corrija os erros acima e tente novamente")
-                Exit For
+            ' The note about employees without PIS is appended only when the message is exactly the
+            ' cancel text, that is, a cancel with no other error recorded.
+            If Pis_invalido And mensagem.ToString = "Operação Cancelada" Then
+                mensagem.Append("Alguns funcionários não possuem PIS configurado. Verifique os cadastros para fazer o envio")
             End If
 
-            If FAIL = True Then swr_EnvioOK.WriteLine(TiraZerosEsquerda(f.Pis.Trim))
+            ''isto não é 100 % garantia, porém, pode avisar o dia em que estiver funcionando para alguns usuarios 
+            ''e os demais ainda nao estiver, pode-se customizar de acordo com a necessidade de cada um
+            swr_Config_Arquivo.WriteLine(CInt(ArquivoTexto))
 
+            ' The line written just above is CInt(ArquivoTexto). In Visual Basic CInt(True) is -1, so
+            ' the file holds -1 after a USB export and 0 after a network send.
+            ' FileClose completes USERS.ubs and applies only in file mode.
+            If ArquivoTexto Then _objController.FileClose()
 
-            If cancelou Then
-                mensagem.Append("Operação Cancelada")
-                Exit For
+            If mensagem.Length > 0 Then
+                Return mensagem.ToString
             End If
-
-        Next
-
-        ' The note about employees without PIS is appended only when the message is exactly the
-        ' cancel text, that is, a cancel with no other error recorded.
-        If Pis_invalido And mensagem.ToString = "Operação Cancelada" Then
-            mensagem.Append("Alguns funcionários não possuem PIS configurado. Verifique os cadastros para fazer o envio")
-        End If
-
-        ''isto não é 100 % garantia, porém, pode avisar o dia em que estiver funcionando para alguns usuarios 
-        ''e os demais ainda nao estiver, pode-se customizar de acordo com a necessidade de cada um
-        swr_Config_Arquivo.WriteLine(CInt(ArquivoTexto))
-
-        ' The line written just above is CInt(ArquivoTexto). In Visual Basic CInt(True) is -1, so
-        ' the file holds -1 after a USB export and 0 after a network send.
-        swr_Config_Arquivo.Close()
-        swr_EnvioOK.Close()
-        ' FileClose completes USERS.ubs and applies only in file mode.
-        If ArquivoTexto Then _objController.FileClose()
-
-        If mensagem.Length > 0 Then
-            Return mensagem.ToString
-        End If
-        Return ""
+            Return ""
+        Catch ex As Exception
+            Return ex.Message
+        Finally
+            swr_Config_Arquivo.Close()
+            swr_EnvioOK.Close()
+        End Try
 
     End Function
 #End Region

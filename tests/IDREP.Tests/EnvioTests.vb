@@ -137,6 +137,16 @@ Public Class EnvioTests
     End Sub
 
     <Fact>
+    Public Sub EnviaFuncionarios_SemArquivoDeEmpresaDevolveOErro()
+        Prepara()
+        EscreveArquivo("fun_sai.txt", Funcionario("123", "Ana", "12345678919", "I"))
+        Using rep As New clsIDDATA(1)
+            Assert.Contains("emp_sai.txt", rep.EnviaFuncionarios(False, ""))
+        End Using
+        Assert.Empty(Memoria.<Usuarios>)
+    End Sub
+
+    <Fact>
     Public Sub Cancelar_InterrompeOEnvio()
         Dim pasta As String = Prepara()
         RodandoServico = False
