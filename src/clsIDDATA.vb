@@ -314,6 +314,7 @@ Public Class clsIDDATA
             sr.Close()
             Return emp
         Else
+            sr.Close()
             Return Nothing
         End If
     End Function
@@ -370,39 +371,41 @@ Public Class clsIDDATA
         Dim flist As New List(Of IDDataFuncionario)
 
         If File.Exists(CaminhoSistema & "fun_sai.txt") = False Then Return Nothing
-        Dim sr As New StreamReader(CaminhoSistema & "fun_sai.txt", ANSI)
         Dim sr2 As New StreamReader(CaminhoSistema & "emp_sai.txt", ANSI)
+        Dim sr As New StreamReader(CaminhoSistema & "fun_sai.txt", ANSI)
+        ' The readers are closed also when a line throws.
+        Try
+            Dim ftmp As String = sr2.ReadLine
+            Dim linha As New String("")
 
-        Dim ftmp As String = sr2.ReadLine
-        Dim linha As New String("")
+            While sr.EndOfStream = False
+                linha = sr.ReadLine
+                If linha.Length < 10 Then Continue While
 
-        While sr.EndOfStream = False
-            linha = sr.ReadLine
-            If linha.Length < 10 Then Continue While
+                f.Nome = linha.Substring(24, 50).Trim
+                f.CodBarras = linha.Substring(0, 20).Trim
+                f.Pis = linha.Substring(74, 11).Trim.PadLeft(11, "0")
+                f.TipoIdentifEmpresa = ftmp.Substring(0, 1)
+                f.IdentifiEmpresa = ColocaMascara(ftmp.Substring(1, 14), f.TipoIdentifEmpresa = TipoIdentificadorEmpresa.CPF).Trim
 
-            f.Nome = linha.Substring(24, 50).Trim
-            f.CodBarras = linha.Substring(0, 20).Trim
-            f.Pis = linha.Substring(74, 11).Trim.PadLeft(11, "0")
-            f.TipoIdentifEmpresa = ftmp.Substring(0, 1)
-            f.IdentifiEmpresa = ColocaMascara(ftmp.Substring(1, 14), f.TipoIdentifEmpresa = TipoIdentificadorEmpresa.CPF).Trim
+                Select Case linha.Substring(95, 1).ToUpper
+                    Case "I"
+                        f.Status = TipoOperacao.Inclusao
+                    Case "A"
+                        f.Status = TipoOperacao.Alteracao
+                    Case "E"
+                        f.Status = TipoOperacao.Exclusao
+                End Select
 
-            Select Case linha.Substring(95, 1).ToUpper
-                Case "I"
-                    f.Status = TipoOperacao.Inclusao
-                Case "A"
-                    f.Status = TipoOperacao.Alteracao
-                Case "E"
-                    f.Status = TipoOperacao.Exclusao
-            End Select
-
-            ' f is a Structure, so Add stores a copy, and the next line's values do not alter
-            ' earlier entries.
-            flist.Add(f)
-            If cancelou Then Exit While
-        End While
-
-        sr.Close()
-        sr2.Close()
+                ' f is a Structure, so Add stores a copy, and the next line's values do not alter
+                ' earlier entries.
+                flist.Add(f)
+                If cancelou Then Exit While
+            End While
+        Finally
+            sr.Close()
+            sr2.Close()
+        End Try
 
         If flist.Count > 0 Then
             Return flist
