@@ -691,7 +691,10 @@ Public Class clsIDDATA
 #Region "Envio/Recebimento do Nível de Segurança"
 
     Public Function EnviaNivelSeguranca(Nivel As Byte) As Boolean
-        If Not Conecta() Then Mensagem("Falha ao conectar com o equipamento", MsgBoxStyle.Critical)
+        If Not Conecta() Then
+            Mensagem("Falha ao conectar com o equipamento", MsgBoxStyle.Critical)
+            Return False
+        End If
         Return _objController.SetBiometricSecurity(Nivel)
     End Function
 
