@@ -163,9 +163,14 @@ Public Class clsIDDATA
         If Not System.Net.IPAddress.TryParse(ipTeste, ipValido) Then
             ' A value that is not an IP literal is resolved by DNS, and the first address is used.
             ' cfg is a Structure copy, so meuCONFIGS.IP keeps the host name, and SalvaConfig
-            ' writes the name back, not the resolved address. GetHostEntry throws for an unknown
-            ' name, and nothing in Conecta catches it.
-            cfg.IP = System.Net.Dns.GetHostEntry(cfg.IP).AddressList(0).ToString()
+            ' writes the name back, not the resolved address. A name that does not resolve, such
+            ' as a mistyped 192.168.0.256, fails the connection like an unanswered ping.
+            Try
+                cfg.IP = System.Net.Dns.GetHostEntry(cfg.IP).AddressList(0).ToString()
+            Catch ex As Exception
+                _bConnected = False
+                Return _bConnected
+            End Try
         End If
 
         ' When DesativarICMP is True, the reachability check is skipped and the connection is

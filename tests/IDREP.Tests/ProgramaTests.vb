@@ -60,7 +60,7 @@ Public Class ProgramaTests
 
     <Fact>
     Public Sub Comunicacao_EnviaAsConfiguracoesDeRede()
-        Prepara()
+        Dim pasta As String = Prepara()
         modPRINCIPAL.Main({"comunicacao", "1"})
         Dim equipamento As XElement = Memoria.<Equipamento>.Single
         Assert.Equal("10.1.1.224", equipamento.<IP>.Value)
@@ -68,6 +68,11 @@ Public Class ProgramaTests
         Assert.Equal("10.1.1.254", equipamento.<Gateway>.Value)
         Assert.Equal("7000", equipamento.<Porta>.Value)
         Assert.Contains("Configurações de comunicação enviadas com êxito", Log)
+
+        ' An IP that is no address and no known name fails the connection.
+        File.WriteAllLines(pasta & "iddata_config001.ini", {"192.168.0.256", "7000", "1", "0", "50", "False"})
+        modPRINCIPAL.Main({"comunicacao", "1"})
+        Assert.Contains("Falha ao enviar configurações de comunicação", Log)
     End Sub
 
 End Class
