@@ -380,7 +380,7 @@ Public Class clsIDDATA
         Dim sr As New StreamReader(CaminhoSistema & "fun_sai.txt", ANSI)
         ' The readers are closed also when a line throws.
         Try
-            Dim ftmp As String = sr2.ReadLine
+            Dim linhaEmpresa As String = sr2.ReadLine
             Dim linha As New String("")
 
             While sr.EndOfStream = False
@@ -390,8 +390,8 @@ Public Class clsIDDATA
                 f.Nome = linha.Substring(24, 50).Trim
                 f.CodBarras = linha.Substring(0, 20).Trim
                 f.Pis = linha.Substring(74, 11).Trim.PadLeft(11, "0")
-                f.TipoIdentifEmpresa = ftmp.Substring(0, 1)
-                f.IdentifiEmpresa = ColocaMascara(ftmp.Substring(1, 14), f.TipoIdentifEmpresa = TipoIdentificadorEmpresa.CPF).Trim
+                f.TipoIdentifEmpresa = linhaEmpresa.Substring(0, 1)
+                f.IdentifiEmpresa = ColocaMascara(linhaEmpresa.Substring(1, 14), f.TipoIdentifEmpresa = TipoIdentificadorEmpresa.CPF).Trim
 
                 Select Case linha.Substring(95, 1).ToUpper
                     Case "I"
@@ -557,7 +557,7 @@ Public Class clsIDDATA
             Dim linha As New StringBuilder
             Dim nsrConfig As UInteger = meuCONFIGS.NSR
 
-            Dim _tipo As Byte
+            Dim _dia As Byte
             Dim _motivo As Byte
             Dim _mes As Byte
             Dim _ano As UInt16
@@ -583,7 +583,7 @@ Public Class clsIDDATA
                 ' the NSR of the last written record.
                 If cancelou Then Exit For
 
-                _tipo = 0
+                _dia = 0
                 _motivo = 0
                 ' Each record gets its own retries.
                 tentativas = 0
@@ -601,11 +601,11 @@ Public Class clsIDDATA
                         _mes = 0
                         _hora = 0
                         _minuto = 0
-                        _tipo = 0
+                        _dia = 0
 
-                        _objController.GetLogType3(_nsrLido, _motivo, _tipo, _mes, _ano, _hora, _minuto, _pis)
+                        _objController.GetLogType3(_nsrLido, _motivo, _dia, _mes, _ano, _hora, _minuto, _pis)
 
-                        If _motivo = 3 AndAlso _tipo > 0 AndAlso _nsrLido = I AndAlso Not _nsr_controle.Contains(_nsrLido) Then
+                        If _motivo = 3 AndAlso _dia > 0 AndAlso _nsrLido = I AndAlso Not _nsr_controle.Contains(_nsrLido) Then
                             Exit While
                         End If
 
@@ -613,18 +613,18 @@ Public Class clsIDDATA
                         ' read is retried after 250 ms.
                         If _motivo <> 3 And _motivo <> 0 Then Continue For
                         If tentativas > 10 Then
-                            _tipo = 0
+                            _dia = 0
                             Continue For
                         End If
                         tentativas = tentativas + 1
                         Threading.Thread.Sleep(250)
                     End While
 
-                    If _tipo > 0 And _motivo = 3 Then
+                    If _dia > 0 And _motivo = 3 Then
                         _nsr_controle.Add(_nsrLido)
                         ' Each line has fixed columns: an 11-digit PIS, space, 10-digit NSR,
-                        ' space, 3-digit motive, space, the date as dd/MM/yyyy with _tipo in the
-                        ' day position, space, then HH:mm. For example, NSR 42 with motive 3 gives
+                        ' space, 3-digit motive, space, the date as dd/MM/yyyy, space, then HH:mm.
+                        ' For example, NSR 42 with motive 3 gives
                         ' "… 0000000042 003 dd/MM/yyyy HH:mm".
                         linha.Length = 0
                         linha.Append(_pis.PadLeft(11, "0").Substring(Math.Max(_pis.Length, 11) - 11))
@@ -633,7 +633,7 @@ Public Class clsIDDATA
                         linha.Append(" ")
                         linha.Append(_motivo.ToString.PadLeft(3, "0"))
                         linha.Append(" ")
-                        linha.Append(_tipo.ToString.PadLeft(2, "0"))
+                        linha.Append(_dia.ToString.PadLeft(2, "0"))
                         linha.Append("/")
                         linha.Append(_mes.ToString.PadLeft(2, "0"))
                         linha.Append("/")
@@ -647,7 +647,7 @@ Public Class clsIDDATA
                         rsEQUIP_SAI.AppendLine(linha.ToString)
                     End If
                     ' This line is reached only through the Exit While above, which needs motive
-                    ' 3, a nonzero _tipo and a matching NSR. So nsrConfig advances only to records
+                    ' 3, a nonzero _dia and a matching NSR. So nsrConfig advances only to records
                     ' that were written. A skipped NSR below a later written one is not asked for
                     ' again on the next run.
                     nsrConfig = I
@@ -729,7 +729,7 @@ Public Class clsIDDATA
             Dim objConfig = CarregaConfigs(meuCONFIGS.Codigo)
 
             Dim Pis_invalido As Boolean = False
-            Dim FAIL As Boolean = False
+            Dim sucesso As Boolean = False
             Dim NumTemplatesFIM1 As UShort
             Dim NumTemplatesFIM2 As Byte
             Dim Templates_FIM1(403) As Byte
@@ -764,10 +764,10 @@ Public Class clsIDDATA
             For Each f As IDDataFuncionario In listaF
 
                 qtdeProcessados += 1
-                ' FAIL holds the last controller result, with True meaning the device accepted the
-                ' call. Only True adds the PIS to envio_ok.txt at the end of the iteration. In file
-                ' mode FAIL stays False, and the PIS is written right after the export instead.
-                FAIL = False
+                ' sucesso holds the last controller result. Only True adds the PIS to envio_ok.txt at
+                ' the end of the iteration. In file mode it stays False, and the PIS is written right
+                ' after the export instead.
+                sucesso = False
                 RaiseEvent Progresso("", listaF.Count, qtdeProcessados)
 
                 ' Up to three tries per employee, but only an exception leads to another try. A try
@@ -802,9 +802,9 @@ Public Class clsIDDATA
                         ' throw.
                         If Not UInteger.TryParse(s, matricula) Then s = "0"
 
-                        Dim Piss As Long
+                        Dim pisNumero As Long
 
-                        If Long.TryParse(f.Pis, Piss) Then
+                        If Long.TryParse(f.Pis, pisNumero) Then
                             If CLng(f.Pis) = 0 Then
                                 Pis_invalido = True
                             End If
@@ -823,14 +823,14 @@ Public Class clsIDDATA
                         End If
 
                         f.Nome = Tira_Acentos(f.Nome).Replace("´", "")
-                        Dim tamanho As String = ""
+                        Dim nome As String = ""
                         For Each c As Char In f.Nome.ToCharArray
                             ' The name keeps only letters, digits, spaces, commas and periods, and is
                             ' cut to 52 characters, matching the 52-character name buffer used with
                             ' GetUserData.
-                            If Char.IsLetter(c) Or Char.IsDigit(c) Or c = " " Or c = "," Or c = "." Then tamanho += c
+                            If Char.IsLetter(c) Or Char.IsDigit(c) Or c = " " Or c = "," Or c = "." Then nome += c
                         Next
-                        If tamanho.Length > 52 Then tamanho = tamanho.Substring(0, 52)
+                        If nome.Length > 52 Then nome = nome.Substring(0, 52)
 
                         Dim Cod_Barras As UShort
                         ' A value above 65535, or a blank one, leaves Cod_Barras at 0.
@@ -844,12 +844,12 @@ Public Class clsIDDATA
 
                                     ' A new user is sent with an empty biometric block.
                                     Array.Resize(BioConcatenada, 0)
-                                    FAIL = _objController.AddUser(f.Pis, tamanho, CUInt(s), matr_aux, CByte(0), CUInt(Cod_Barras), CByte(0), 4, "", Nothing, 0, 0, BioConcatenada)
+                                    sucesso = _objController.AddUser(f.Pis, nome, CUInt(s), matr_aux, CByte(0), CUInt(Cod_Barras), CByte(0), 4, "", Nothing, 0, 0, BioConcatenada)
 
                                 Case TipoOperacao.Alteracao
 
                                     'Necessário ler, checar eventuais excluídos, alterar se encontrado
-                                    FAIL = _objController.ReadUserData(f.Pis)
+                                    sucesso = _objController.ReadUserData(f.Pis)
                                     ' GetUserData is called only after the read request has had time
                                     ' to answer.
                                     AguardaRetorno()
@@ -857,7 +857,7 @@ Public Class clsIDDATA
                                     ' Reading back the stored user lets the change below resend its
                                     ' fingerprints. When the read fails, the template counts and
                                     ' buffers are zeroed.
-                                    If FAIL Then
+                                    If sucesso Then
                                         Dim s_aux1 As New String(" ", 11)
                                         Dim s_aux2 As New String(" ", 52)
                                         Dim u_aux As UInteger = 0
@@ -868,10 +868,10 @@ Public Class clsIDDATA
                                         Dim s_aux4 As String = New String(" ", 8)
                                         Dim biometria As New IO.MemoryStream
 
-                                        FAIL = _objController.GetUserData(s_aux1, s_aux2, u_aux, s_aux3, b_aux1, us_aux, b_aux2, s_aux4, 0, biometria, NumTemplatesFIM1, NumTemplatesFIM2, Templates_FIM1, Templates_FIM2)
+                                        sucesso = _objController.GetUserData(s_aux1, s_aux2, u_aux, s_aux3, b_aux1, us_aux, b_aux2, s_aux4, 0, biometria, NumTemplatesFIM1, NumTemplatesFIM2, Templates_FIM1, Templates_FIM2)
                                     End If
 
-                                    If Not FAIL Then
+                                    If Not sucesso Then
                                         NumTemplatesFIM1 = 0
                                         NumTemplatesFIM2 = 0
                                         Array.Clear(Templates_FIM1, 0, Templates_FIM1.Length)
@@ -880,18 +880,17 @@ Public Class clsIDDATA
                                         ' Templates_FIM1 went in as GetUserData's 13th argument and
                                         ' Templates_FIM2 as the 14th. The block is therefore the 13th
                                         ' argument's bytes at offsets 0 to 403, then the 14th's, 808
-                                        ' bytes in all. ReceberBiometrias builds the same layout,
-                                        ' though its local names are the other way round.
+                                        ' bytes in all. ReceberBiometrias builds the same layout.
                                         Array.Resize(BioConcatenada, (Templates_FIM1.Length + Templates_FIM2.Length))
                                         Array.Copy(Templates_FIM1, BioConcatenada, Templates_FIM1.Length)
                                         Array.ConstrainedCopy(Templates_FIM2, 0, BioConcatenada, Templates_FIM1.Length, Templates_FIM2.Length)
                                     End If
 
-                                    FAIL = _objController.ChangeUserData(f.Pis, f.Pis, tamanho, CUInt(s), matr_aux, CByte(0), Cod_Barras, CByte(0), "", Nothing, NumTemplatesFIM1, NumTemplatesFIM2, BioConcatenada)
+                                    sucesso = _objController.ChangeUserData(f.Pis, f.Pis, nome, CUInt(s), matr_aux, CByte(0), Cod_Barras, CByte(0), "", Nothing, NumTemplatesFIM1, NumTemplatesFIM2, BioConcatenada)
 
                                 Case TipoOperacao.Exclusao
 
-                                    FAIL = _objController.DeleteUser(f.Pis)
+                                    sucesso = _objController.DeleteUser(f.Pis)
 
                             End Select
                             AguardaRetorno()
@@ -917,7 +916,7 @@ Public Class clsIDDATA
                     Exit For
                 End If
 
-                If FAIL = True Then swr_EnvioOK.WriteLine(TiraZerosEsquerda(f.Pis.Trim))
+                If sucesso = True Then swr_EnvioOK.WriteLine(TiraZerosEsquerda(f.Pis.Trim))
 
 
                 If cancelou Then
@@ -1682,16 +1681,16 @@ Public Class clsIDDATA
             Return False
         End If
 
-        Dim u_aux As UInteger
+        Dim totalUsuarios As UInteger
         Dim s_pis As String = ""
         Dim s_nome As New String("")
         Dim s_codigo As UInteger
         Dim s_codbar As String
-        Dim s_codBarUsb As UInt16
-        Dim s_codUsb As UInt16 = 0US
-        Dim b_tipo As Byte = 0
-        Dim templates_FIM2(403) As Byte
+        Dim s_numerocartao As UInt16
+        Dim s_bioTamanho As UInt16 = 0US
+        Dim b_bioQuantidade As Byte = 0
         Dim templates_FIM1(403) As Byte
+        Dim templates_FIM2(403) As Byte
         Dim templates_concatenados(0) As Byte
         Dim cont_tentativas As Integer
 
@@ -1703,7 +1702,7 @@ Public Class clsIDDATA
             If _objController.RequestTotalUsers Then
                 AguardaRetorno()
 
-                If Not _objController.GetTotalUsers(u_aux) Then Return False
+                If Not _objController.GetTotalUsers(totalUsuarios) Then Return False
             Else
                 Return False
             End If
@@ -1716,13 +1715,13 @@ Public Class clsIDDATA
             tabela.Columns.Add(New DataColumn("BioQuantidade", GetType(Byte)))
             tabela.Columns.Add(New DataColumn("BioTamanho", GetType(Integer)))
 
-            For i As UInteger = 1 To u_aux
+            For i As UInteger = 1 To totalUsuarios
 
 
                 System.Windows.Forms.Application.DoEvents()
                 AguardaRetorno()
 
-                RaiseEvent Progresso("Verificando {0} de {1}", u_aux, i)
+                RaiseEvent Progresso("Verificando {0} de {1}", totalUsuarios, i)
 
                 ' Cancelling returns False, and rows already added stay in tabela.
                 If cancelou Then Return False
@@ -1742,18 +1741,18 @@ Public Class clsIDDATA
                         s_nome = New String(" ", 52)
                         s_codigo = 0UI
                         s_codbar = New String(" ", 20)
-                        s_codBarUsb = 0US
-                        s_codUsb = 0US
-                        b_tipo = 0
+                        s_numerocartao = 0US
+                        s_bioTamanho = 0US
+                        b_bioQuantidade = 0
 
-                        Array.Clear(templates_FIM2, 0, templates_FIM2.Length)
                         Array.Clear(templates_FIM1, 0, templates_FIM1.Length)
+                        Array.Clear(templates_FIM2, 0, templates_FIM2.Length)
                         Array.Clear(templates_concatenados, 0, templates_concatenados.Length)
 
                         System.Threading.Thread.Sleep(1000)
                         System.Windows.Forms.Application.DoEvents()
 
-                        If Not _objController.GetUserData(s_pis, s_nome, s_codigo, s_codbar, 0, s_codBarUsb, 0, New String(" ", 8), 0US, New IO.MemoryStream, s_codUsb, b_tipo, templates_FIM2, templates_FIM1) Then
+                        If Not _objController.GetUserData(s_pis, s_nome, s_codigo, s_codbar, 0, s_numerocartao, 0, New String(" ", 8), 0US, New IO.MemoryStream, s_bioTamanho, b_bioQuantidade, templates_FIM1, templates_FIM2) Then
                             Return False
                         End If
 
@@ -1782,20 +1781,20 @@ Public Class clsIDDATA
                 Loop
 
                 ' Users whose 11th or 12th GetUserData value is zero get no row.
-                If s_codUsb = 0US OrElse b_tipo = 0 Then Continue For
+                If s_bioTamanho = 0US OrElse b_bioQuantidade = 0 Then Continue For
 
-                ' templates_FIM2 went in as GetUserData's 13th argument and templates_FIM1 as the
-                ' 14th. This gives the same 13th-then-14th layout that EnviaFuncionarios builds
-                ' under the opposite local names: 404 + 404 = 808 bytes.
-                Array.Resize(templates_concatenados, (templates_FIM2.Length + templates_FIM1.Length))
-                Array.Copy(templates_FIM2, templates_concatenados, templates_FIM2.Length)
-                Array.ConstrainedCopy(templates_FIM1, 0, templates_concatenados, templates_FIM2.Length, templates_FIM1.Length)
+                ' templates_FIM1 went in as GetUserData's 13th argument and templates_FIM2 as the
+                ' 14th. This gives the same 13th-then-14th layout that EnviaFuncionarios builds:
+                ' 404 + 404 = 808 bytes.
+                Array.Resize(templates_concatenados, (templates_FIM1.Length + templates_FIM2.Length))
+                Array.Copy(templates_FIM1, templates_concatenados, templates_FIM1.Length)
+                Array.ConstrainedCopy(templates_FIM2, 0, templates_concatenados, templates_FIM1.Length, templates_FIM2.Length)
 
                 ' Once the array is already 808 long, Array.Resize does nothing, so without Clone
                 ' every row after the first would share one buffer. BioTamanho takes GetUserData's
                 ' 11th value and BioQuantidade its 12th. Those are the positions in which
                 ' EnviarBiometrias passes them back to AddUser and ChangeUserData.
-                tabela.Rows.Add(s_codigo, s_pis, s_nome, templates_concatenados.Clone, b_tipo, s_codUsb)
+                tabela.Rows.Add(s_codigo, s_pis, s_nome, templates_concatenados.Clone, b_bioQuantidade, s_bioTamanho)
 
             Next
 
@@ -1826,11 +1825,11 @@ Public Class clsIDDATA
         Dim s_pis As String
         Dim s_codigo As UInteger
         Dim s_codBar As String
-        Dim s_codUsb As UInt16
+        Dim s_numerocartao As UInt16
         Dim s_bioTamanho As UInt16
-        Dim b_tipo As Byte
-        Dim templates_fim2(403) As Byte
+        Dim b_bioQuantidade As Byte
         Dim templates_fim1(403) As Byte
+        Dim templates_fim2(403) As Byte
         Dim templates_concatenados(0) As Byte
 
         Try
@@ -1848,24 +1847,24 @@ Public Class clsIDDATA
                     s_nome = New String(" ", 52)
                     s_codigo = 0
                     s_codBar = New String(" ", 20)
-                    s_codUsb = 0
+                    s_numerocartao = 0
                     s_bioTamanho = 0
-                    b_tipo = 0
+                    b_bioQuantidade = 0
 
-                    Array.Clear(templates_fim2, 0, templates_fim2.Length)
                     Array.Clear(templates_fim1, 0, templates_fim1.Length)
+                    Array.Clear(templates_fim2, 0, templates_fim2.Length)
 
-                    If _objController.GetUserData(s_pis, s_nome, s_codigo, s_codBar, 0, s_codUsb, 0, New String(" ", 8), 0, New IO.MemoryStream, s_bioTamanho, b_tipo, templates_fim2, templates_fim1) Then
+                    If _objController.GetUserData(s_pis, s_nome, s_codigo, s_codBar, 0, s_numerocartao, 0, New String(" ", 8), 0, New IO.MemoryStream, s_bioTamanho, b_bioQuantidade, templates_fim1, templates_fim2) Then
 
                         s_bioTamanho = 0
-                        b_tipo = 0
+                        b_bioQuantidade = 0
 
-                        Array.Clear(templates_fim2, 0, templates_fim2.Length)
                         Array.Clear(templates_fim1, 0, templates_fim1.Length)
+                        Array.Clear(templates_fim2, 0, templates_fim2.Length)
 
                         ' templates_concatenados is never filled here, so the block sent is the
                         ' single zero byte from its declaration.
-                        If Not _objController.ChangeUserData(s_pis, s_pis, s_nome, s_codigo, s_codBar, 0, s_codUsb, 0, "", Nothing, s_bioTamanho, b_tipo, templates_concatenados) Then
+                        If Not _objController.ChangeUserData(s_pis, s_pis, s_nome, s_codigo, s_codBar, 0, s_numerocartao, 0, "", Nothing, s_bioTamanho, b_bioQuantidade, templates_concatenados) Then
 
                             Return False
 
@@ -1915,10 +1914,10 @@ Public Class clsIDDATA
         Dim s_matricula As UInteger
         Dim s_codBarPleno As String
         Dim s_numerocartao As UInt16
-        Dim s_codUsb As UInt16
-        Dim b_tipo As Byte
-        Dim templates_fim2(403) As Byte
+        Dim s_bioTamanho As UInt16
+        Dim b_bioQuantidade As Byte
         Dim templates_fim1(403) As Byte
+        Dim templates_fim2(403) As Byte
         Dim templates_concatenados(0) As Byte
 
         Try
@@ -1937,13 +1936,13 @@ Public Class clsIDDATA
                     s_matricula = 0
                     s_codBarPleno = New String(" ", 20)
                     s_numerocartao = 0
-                    s_codUsb = 0
-                    b_tipo = 0
+                    s_bioTamanho = 0
+                    b_bioQuantidade = 0
 
-                    Array.Clear(templates_fim2, 0, templates_fim2.Length)
                     Array.Clear(templates_fim1, 0, templates_fim1.Length)
+                    Array.Clear(templates_fim2, 0, templates_fim2.Length)
 
-                    If _objController.GetUserData(s_pis, s_nome, s_matricula, s_codBarPleno, 0, s_numerocartao, 0, New String(" ", 8), 0, New IO.MemoryStream, s_codUsb, b_tipo, templates_fim2, templates_fim1) Then
+                    If _objController.GetUserData(s_pis, s_nome, s_matricula, s_codBarPleno, 0, s_numerocartao, 0, New String(" ", 8), 0, New IO.MemoryStream, s_bioTamanho, b_bioQuantidade, templates_fim1, templates_fim2) Then
 
                         ' Pis must match the device's 11-character form exactly. Any difference
                         ' sends the employee through AddUser as a new user instead of changing the

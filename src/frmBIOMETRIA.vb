@@ -458,7 +458,7 @@ Public Class frmBIOMETRIA
         MensagemProcesso(True, String.Format("Enviando biometrias"))
 
         Dim listaBios As New List(Of clsIDDATA.IDDataFuncionario)
-        Dim sql As New StringBuilder
+        Dim nomesSemIdentificador As New StringBuilder
         Dim totalDigitaisNaoEncontradas As Integer
         Dim temFuncSemCodBarra As Boolean = False
 
@@ -474,11 +474,11 @@ Public Class frmBIOMETRIA
                     ' Names are listed for the first 10 employees only, "Entre outros, " is added
                     ' once at the 11th, and later ones are just counted.
                     If totalDigitaisNaoEncontradas < 10 Then
-                        sql.Append(DTFuncionario.Rows(0)("nome"))
-                        sql.Append(vbNewLine)
+                        nomesSemIdentificador.Append(DTFuncionario.Rows(0)("nome"))
+                        nomesSemIdentificador.Append(vbNewLine)
                         temFuncSemCodBarra = True
                     ElseIf totalDigitaisNaoEncontradas = 10 Then
-                        sql.Append("Entre outros, ")
+                        nomesSemIdentificador.Append("Entre outros, ")
                     End If
                     totalDigitaisNaoEncontradas += 1
                 Else
@@ -540,7 +540,7 @@ Public Class frmBIOMETRIA
             Dim msg As New StringBuilder
             msg.Append("Não foi possível enviar as digitais para as seguintes pessoas, pois não há N°Identificador vinculado à elas: ")
             msg.Append(vbNewLine)
-            msg.Append(sql.ToString)
+            msg.Append(nomesSemIdentificador.ToString)
 
             Mensagem(msg.ToString, 48)
         End If
