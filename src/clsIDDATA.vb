@@ -81,7 +81,7 @@ Public Class clsIDDATA
     Dim meuCONFIGS As DadosConfig
 
     ''' <summary>
-    ''' Used only by EnviaEmpresas. EnviaFuncionarios has its own literal of three tries.
+    ''' The tries of each send in EnviaEmpresas and of each employee in EnviaFuncionarios.
     ''' </summary>
     Const N_TENTATIVAS As Integer = 3
 
@@ -98,13 +98,13 @@ Public Class clsIDDATA
     End Property
 
     ''' <summary>
-    ''' Polls the connection state up to 11 times, 200 ms apart, while it equals 4, then always
-    ''' waits 200 ms more. That is at least 0.2 s and at most 11 × 0.2 + 0.2 = 2.4 s. It reports
+    ''' Polls the connection state up to 11 times, 200 ms apart, while a response is awaited, then
+    ''' always waits 200 ms more. That is at least 0.2 s and at most 11 × 0.2 + 0.2 = 2.4 s. It reports
     ''' nothing, so callers must check the result of the Get call that follows.
     ''' </summary>
     Private Sub AguardaRetorno()
         For i = 0 To 10
-            If (_objController.GetConnectionState() <> 4) Then
+            If (_objController.GetConnectionState() <> enuConnectionState.enuConnection_WaitingResponse) Then
                 Exit For
             End If
             Thread.Sleep(200)
@@ -464,7 +464,7 @@ Public Class clsIDDATA
     Public Function EnviaEmpresas() As String
 
         Dim empresa As IDDataEmpresa = ConverteEmpresa()
-        Dim configsEmpresa = CarregaConfigs(meuCONFIGS.Codigo)
+        CarregaConfigs(meuCONFIGS.Codigo)
 
         If String.IsNullOrEmpty(empresa.Nome) Then Return "Arquivo de empresa não encontrado"
         If Not Conecta() Then Return "Falha ao conectar com o equipamento"
@@ -500,8 +500,6 @@ Public Class clsIDDATA
     ''' second. Returns an empty string on success.
     ''' </summary>
     Public Function EnviaDataHora() As String
-
-        Dim oErr As Exception = Nothing
 
         Try
             If Conecta() Then
@@ -726,7 +724,7 @@ Public Class clsIDDATA
             Dim qtdeErros As Integer = 0
             Dim qtdeProcessados As Integer = 0
 
-            Dim objConfig = CarregaConfigs(meuCONFIGS.Codigo)
+            CarregaConfigs(meuCONFIGS.Codigo)
 
             Dim Pis_invalido As Boolean = False
             Dim sucesso As Boolean = False
@@ -744,7 +742,7 @@ Public Class clsIDDATA
                 If Not Conecta() Then Return "Falha ao conectar com o equipamento"
             Else
                 Dim empresa = ConverteEmpresa()
-                Dim configsEmpresa = CarregaConfigs(meuCONFIGS.Codigo)
+                CarregaConfigs(meuCONFIGS.Codigo)
                 If String.IsNullOrEmpty(empresa.Nome) Then Return "Arquivo de empresa não encontrado"
 
                 ' The employer header uses the same CEI rule as EnviaEmpresas: "0" plus the digits.
@@ -772,7 +770,7 @@ Public Class clsIDDATA
 
                 ' Up to three tries per employee, but only an exception leads to another try. A try
                 ' that returns normally, successful or not, ends the loop at Exit For.
-                For i = 1 To 3
+                For i = 1 To N_TENTATIVAS
 
                     Try
 
@@ -805,7 +803,7 @@ Public Class clsIDDATA
                         Dim pisNumero As Long
 
                         If Long.TryParse(f.Pis, pisNumero) Then
-                            If CLng(f.Pis) = 0 Then
+                            If pisNumero = 0 Then
                                 Pis_invalido = True
                             End If
                         Else

@@ -15,8 +15,7 @@ Public Class frmBIOMETRIA
     Private Sub frmBIOMETRIA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         objREP = New clsIDDATA(cod_equipamento)
-        ' Same size as the designer's MinimumSize.
-        Me.Size = New Size(905, 487)
+        Me.Size = Me.MinimumSize
         ' Must run before the listing, because the listing joins on funcionario_id; rows still
         ' null there never appear.
         SincronizarBanco()
@@ -64,7 +63,7 @@ Public Class frmBIOMETRIA
             Next
 
         Catch ex As Exception
-            MsgBox("Houve um erro ao abrir digitais do sistema" & vbNewLine & ex.Message, 16)
+            MsgBox("Houve um erro ao abrir digitais do sistema" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
             GravaErro(ex)
         End Try
 
@@ -137,7 +136,7 @@ Public Class frmBIOMETRIA
             End With
 
         Catch ex As Exception
-            MsgBox("Houve um erro ao listar digitais do sistema" & vbNewLine & ex.Message, 16)
+            MsgBox("Houve um erro ao listar digitais do sistema" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
             GravaErro(ex)
         End Try
 
@@ -177,16 +176,16 @@ Public Class frmBIOMETRIA
 
             If _cancelado Then
 
-                Mensagem("Processo Cancelado", 48)
+                Mensagem("Processo Cancelado", MsgBoxStyle.Exclamation)
                 MensagemProcesso(False)
                 _cancelado = False
 
             Else
 
                 If Not objREP.Conectado Then
-                    Mensagem("Não foi possível conectar com o equipamento", 48)
+                    Mensagem("Não foi possível conectar com o equipamento", MsgBoxStyle.Exclamation)
                 Else
-                    Mensagem("Houve um erro ao listar digitais do equipamento", 48)
+                    Mensagem("Houve um erro ao listar digitais do equipamento", MsgBoxStyle.Exclamation)
                 End If
                 MensagemProcesso(False)
             End If
@@ -220,8 +219,7 @@ Public Class frmBIOMETRIA
 
         If dgvBIO_EQUIP.SelectedRows.Count = 0 Then Exit Sub
 
-        ' 36 is Yes/No buttons (4) plus the question icon (32); 6 is the Yes answer.
-        If MsgBox("Tem certeza que deseja apagar as biometrias selecionadas?", 36) = 6 Then
+        If MsgBox("Tem certeza que deseja apagar as biometrias selecionadas?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
             MensagemProcesso(True, String.Format("Apagando biometrias"))
 
             Dim pis As New List(Of String)
@@ -261,13 +259,13 @@ Public Class frmBIOMETRIA
                     Next
 
                 ElseIf _cancelado Then
-                    Mensagem("Processo Cancelado", 48)
+                    Mensagem("Processo Cancelado", MsgBoxStyle.Exclamation)
                     _cancelado = False
                 Else
                     If Not objREP.Conectado Then
-                        Mensagem("Não foi possível conectar com o equipamento", 48)
+                        Mensagem("Não foi possível conectar com o equipamento", MsgBoxStyle.Exclamation)
                     Else
-                        Mensagem("Houve um erro ao apagar as digitais do equipamento", 48)
+                        Mensagem("Houve um erro ao apagar as digitais do equipamento", MsgBoxStyle.Exclamation)
                     End If
                 End If
 
@@ -340,7 +338,7 @@ Public Class frmBIOMETRIA
             ' next row; the current row is always written.
             If Not _recebendo Then 'verificamos se o click acontecei
                 If _cancelado Then
-                    Mensagem("Processo Cancelado", 48)
+                    Mensagem("Processo Cancelado", MsgBoxStyle.Exclamation)
                     MensagemProcesso(False)
                     Exit Sub
                 Else
@@ -362,7 +360,7 @@ Public Class frmBIOMETRIA
 
             ' Zero means not found; this row is reported and the loop continues with the next one.
             If funcionario_id = 0 Then
-                Mensagem("Funcionário '" & TiraZerosEsquerda(n_identificador) & "' não encontrado no banco de dados", 16)
+                Mensagem("Funcionário '" & TiraZerosEsquerda(n_identificador) & "' não encontrado no banco de dados", MsgBoxStyle.Critical)
             Else
                 ' The update filters only by funcionario_id, so every existing row of that
                 ' employee gets this template. When several selected rows share an employee, the
@@ -515,16 +513,16 @@ Public Class frmBIOMETRIA
             ' On cancel, connection failure or error, the missing-identifier list is suppressed so
             ' that only one message is shown.
             If _cancelado Then
-                Mensagem("Processo Cancelado", 48)
+                Mensagem("Processo Cancelado", MsgBoxStyle.Exclamation)
                 _cancelado = False
                 temFuncSemCodBarra = False
             Else
                 If Not objREP.Conectado Then
-                    Mensagem("Não foi possível conectar com o equipamento", 48)
+                    Mensagem("Não foi possível conectar com o equipamento", MsgBoxStyle.Exclamation)
                     temFuncSemCodBarra = False
                 Else
                     If Not _retorno Then
-                        Mensagem("Houve um erro ao enviar biometrias", 48)
+                        Mensagem("Houve um erro ao enviar biometrias", MsgBoxStyle.Exclamation)
                         temFuncSemCodBarra = False
                     End If
                 End If
@@ -542,7 +540,7 @@ Public Class frmBIOMETRIA
             msg.Append(vbNewLine)
             msg.Append(nomesSemIdentificador.ToString)
 
-            Mensagem(msg.ToString, 48)
+            Mensagem(msg.ToString, MsgBoxStyle.Exclamation)
         End If
 
     End Sub
@@ -577,7 +575,7 @@ Public Class frmBIOMETRIA
 
         If dgvBIO_SISTEMA.SelectedRows.Count = 0 Then Exit Sub
 
-        If MsgBox("Tem certeza que deseja apagar as biometrias selecionadas?", 36) = 6 Then
+        If MsgBox("Tem certeza que deseja apagar as biometrias selecionadas?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
 
 
             Dim BD As New BancoDeDados
@@ -595,7 +593,7 @@ Public Class frmBIOMETRIA
                 CType(dgvBIO_SISTEMA.SelectedRows(i).DataBoundItem, DataRowView).Delete()
 
                 If _cancelado Then
-                    Mensagem("Processo Cancelado", 48)
+                    Mensagem("Processo Cancelado", MsgBoxStyle.Exclamation)
                     _cancelado = False
                     Exit For
                 End If
