@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports Mono.Data.Sqlite
 
 ''' <summary>
-''' Jobs 13 and 14: fingerprints between the database and the device. The database holds Ana (101)
+''' Fingerprints between the database and the device. The database holds Ana (101)
 ''' with a template, Bruno (102) with a template not yet linked to him, and Carlos (103) without
 ''' one; the device holds Ana without a template and Carlos with one.
 ''' </summary>
@@ -168,7 +168,7 @@ Public Class BiometriaTests
 
 End Class
 
-''' <summary>Job 14: frmFUNCIONARIO_DIGITAIS, one employee's fingerprint.</summary>
+''' <summary>frmFUNCIONARIO_DIGITAIS, one employee's fingerprint.</summary>
 Public Class DigitaisTests
 
     Private Shared Function Abre(funcionario As Integer) As frmFUNCIONARIO_DIGITAIS

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 4: frmIDDATA's settings, status, security level and alarms.</summary>
+''' <summary>frmIDDATA's settings, status, security level and alarms.</summary>
 Public Class ConfiguracoesTests
 
     <Fact>

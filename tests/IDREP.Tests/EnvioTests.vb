@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Jobs 5 to 9: frmENVIO sends the employer, the date and time and the employees.</summary>
+''' <summary>frmENVIO sends the employer, the date and time and the employees.</summary>
 Public Class EnvioTests
 
     Private Shared ReadOnly Template As Byte() = Enumerable.Range(0, 808).Select(Function(i) CByte(i Mod 251)).ToArray

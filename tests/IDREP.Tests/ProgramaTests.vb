@@ -1,4 +1,4 @@
-''' <summary>The start (Sub Main) and jobs 10 to 12: punch records, paper roll and network settings.</summary>
+''' <summary>The start (Sub Main), the punch records, paper roll and network settings.</summary>
 Public Class ProgramaTests
 
     <Theory>
